@@ -9,7 +9,7 @@ Public Class ApplicationSettings
     ''' Raised on a successful Save and on Close, so listeners cannot tell which one happened.
     ''' </summary>
     Public Event ApplicationSettingsClose()
-    Private myMainMenu As MainMenu
+    Private myMainMenu As System.Windows.Forms.MainMenu
     Private mySip As New Sip
     Private mbHasBeenResized As Boolean = False
 
@@ -76,7 +76,7 @@ Public Class ApplicationSettings
             If (gobjSetting.IsVC5090) Then
                 Me.WindowState = FormWindowState.Maximized
             Else
-                Me.myMainMenu = New MainMenu()
+                Me.myMainMenu = New System.Windows.Forms.MainMenu()
                 Me.Menu = Me.myMainMenu
             End If
             ' The caller's user-timeout timer is held here and stopped while the form is open;

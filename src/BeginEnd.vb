@@ -69,7 +69,7 @@ Module BeginEnd
     Dim szSQL As String
     Dim myWriter As StreamWriter
     Dim stbValues As System.Text.StringBuilder
-    Dim szPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+    Dim szPath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
 
     Try
 
@@ -238,8 +238,8 @@ Module BeginEnd
   End Sub
 
   Public Sub SetupTimer()
-    ' tRFSend is private and never cleared, so the timer is set up once per run. Later calls from
-    ' ConnectedEvent on each reconnect do nothing here.
+    ' tRFSend is cleared only by UnSetupTimer, so later calls from ConnectedEvent on each
+    ' reconnect do nothing here while the timer runs.
     If (tRFSend Is Nothing) Then
       Dim threadStart As New System.Threading.ThreadStart(AddressOf SetupTheTimer)
       tRFSend = New Threading.Thread(threadStart)
@@ -304,6 +304,13 @@ Module BeginEnd
     End Try
   End Sub
   Public Sub UnSetupTimer()
+    If gobjTimer Is Nothing = False Then
+      If gobjTimer.mtmr Is Nothing = False Then gobjTimer.mtmr.Dispose()
+      If (gobjTimer.mtmrwin Is Nothing = False) Then gobjTimer.mtmrwin.Dispose()
+      gobjTimer = Nothing
+    End If
+    ' Cleared so that SetupTimer can start the timer again.
+    tRFSend = Nothing
   End Sub
   Public Sub UnSetupAutoMessageTimer()
     If gobjAutoMessageTimer Is Nothing = False Then

@@ -5,7 +5,7 @@ Public Class CV30PalletEnquiry
     Private mszScan As String
     Private mtmrUserTimeout As Timer
 
-    Private myMainMenu As MainMenu
+    Private myMainMenu As System.Windows.Forms.MainMenu
     Private mdatLastTransactions As DataSet
     Dim mbHasBeenResized As Boolean = False
 
@@ -31,7 +31,7 @@ Public Class CV30PalletEnquiry
             RadSqlHelper.ResizeScreenForCV31(Me, False, 322, 250, True)
             tabPallet.Size = New Size(tabPallet.Size.Width, tabPallet.Size.Height + 30)
         Else
-            myMainMenu = New MainMenu()
+            myMainMenu = New System.Windows.Forms.MainMenu()
             Me.Menu = myMainMenu
         End If
 

@@ -479,10 +479,10 @@ Partial Public Class GarnevikBinReceipts
             ' Test here for AVO
             If BeginEnd.gobjSetting.IsAvo Then
                 ' set to bin file server route
-                fileType = eFileType.BinRcpt
+                fileType = eFileType.eBinReciept
             Else
                 ' Default to RF file server
-                fileType = eFileType.Rf
+                fileType = eFileType.eBinReciept
             End If
 
             ' We need to ask the users which Docket/s to conert to file.

@@ -33,7 +33,7 @@ Public Class LoadoutValidation
     Private mbSendPalletWhenLoadingOutByEnvelope As Boolean = False
     Private mszEnvelopeNumber As String = ""
     Private mtmrUserTimeout As Timer
-    Private myMainMenu As MainMenu
+    Private myMainMenu As System.Windows.Forms.MainMenu
     Private mbFormIsLoading As Boolean = False
     Private mbHasBeenResized As Boolean = False
 
@@ -61,7 +61,7 @@ Public Class LoadoutValidation
         If BeginEnd.gobjSetting.IsVC5090 Then
             Me.WindowState = FormWindowState.Maximized
         Else
-            myMainMenu = New MainMenu()
+            myMainMenu = New System.Windows.Forms.MainMenu()
             Me.Menu = myMainMenu
         End If
 

@@ -12,7 +12,7 @@ Friend Class Log
         Dim szFilePath As String
         Dim bAppend As Boolean
 
-        szFilePath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+        szFilePath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
 
         Try
 

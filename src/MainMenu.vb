@@ -322,27 +322,27 @@ Public Class MainMenu
         Try
             mszCurrentIPAddress = gobjSetting.DeviceIPAddress
             If gobjSetting.IsCV30 Then
-                nOsdForm = OnScreenData.eFORM.CV30
+                nOsdForm = OnScreenData.eFORM.eCV30MAIN
                 MainMenuCV30()
             End If
             ' CV31 shares the CV30 OSD form type but not the MainMenuCV30 layout; it is resized by
             ' ResizeScreenForCV31 instead.
             If gobjSetting.IsCV31 Then
-                nOsdForm = OnScreenData.eFORM.CV30
+                nOsdForm = OnScreenData.eFORM.eCV30MAIN
                 PictureBox1.Visible = False
                 ResizeScreenForCV31(Me, True, 0, 0, False)
             End If
             ' After MainMenuVC5090, tabRF is Nothing and the kept buttons sit directly on the
             ' form.
             If gobjSetting.IsVC5090 Then
-                nOsdForm = OnScreenData.eFORM.VC5090
+                nOsdForm = OnScreenData.eFORM.eVC5090MAIN
                 MainMenuVC5090()
             End If
 
             If CBool(gobjSetting.UseOSD) Then
                 mobjOSD = New OnScreenData(nOsdForm)
                 Select Case nOsdForm
-                    Case OnScreenData.eFORM.CV30, OnScreenData.eFORM.VC5090
+                    Case OnScreenData.eFORM.eCV30MAIN, OnScreenData.eFORM.eVC5090MAIN
                         Me.Controls.Add(mobjOSD)
                     Case Else
                         TabPage1.Controls.Add(mobjOSD)
@@ -1197,7 +1197,7 @@ Public Class MainMenu
             RemoveAutoRF()
 
             szCurrentPath = GetCurrentPath()
-            szDbLocation = szCurrentPath & "\KiwiRf.sdf"
+            szDbLocation = szCurrentPath & "\KiwiRF.sdf"
 
             CloseDatabase(gcnn)
             CompactDb(szCurrentPath, szDbLocation)
@@ -1445,7 +1445,7 @@ Public Class MainMenu
     Private Sub MenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem15.Click
         Dim szError As String
         Try
-            If Not gwebKiwi.EmailErrorToTorvovia(gszUserName, "<< TEST EMAIL >>", szError) Then
+            If Not gwebKiwi.EmailErrorToVelleviks(gszUserName, "<< TEST EMAIL >>", szError) Then
                 MsgBox("Email Error :" & szError)
                 Exit Sub
             End If

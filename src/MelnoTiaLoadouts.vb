@@ -9,7 +9,7 @@ Public Class MelnoTiaLoadouts
     Private mszScan As String
     Private mszEnvelopeNumber As String
     Private mtmrUserTimeout As Timer
-    Private myMainMenu As MainMenu
+    Private myMainMenu As System.Windows.Forms.MainMenu
     Private mszSite As String
     Private mbFormIsLoading As Boolean
     Private mbHasBeenResized As Boolean = False
@@ -68,7 +68,7 @@ Public Class MelnoTiaLoadouts
         If gobjSetting.IsVC5090 Then
             VC5090MelnoTiaLoadouts()
         Else
-            myMainMenu = New MainMenu
+            myMainMenu = New System.Windows.Forms.MainMenu
             Me.Menu = myMainMenu
         End If
 

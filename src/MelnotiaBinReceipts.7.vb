@@ -26,21 +26,6 @@ Partial Public Class MelnotiaBinReceipts
         eReceiptOut
     End Enum
 
-    Private LoadingProgress As Integer
-    Private ReceiptNo As Integer
-    Private DateRecieved As String
-    Private DatePicked As String
-    Private NoOfBins As Long
-    Private PickCo As String
-    Private TruckCo As String
-    Private GrowMethod As String
-    Private Variety As String
-    Private MaturityArea As String
-    Private Note As String
-    Private BinType As String
-    Private BinsScanned As Integer
-    Private CurrentMaturityAreaCount As Long
-    Private ReceivingSite As String
 
     Private Enum eScanType
         eScanned

@@ -109,7 +109,7 @@ SetupScanning:
 
       ' The menu is kept in myMainMenu so the New tab can put it back after the other tabs clear
       ' it.
-      myMainMenu = New MainMenu
+      myMainMenu = New System.Windows.Forms.MainMenu
       Me.Menu = myMainMenu
 
       Me.Show()
@@ -221,7 +221,7 @@ SetupScanning:
   Private mszMasterdataTableSelection As String
   Private mlCurrentDocketID As Integer
   Private mlDocketID As Integer
-  Private myMainMenu As MainMenu
+  Private myMainMenu As System.Windows.Forms.MainMenu
   Private mobjNSSBinReceiptSettings As NSSBinReceiptSettings
 #End Region 'Attributes
 

@@ -36,9 +36,18 @@ Public Class OnScreenData
     Private mlblSignalStrength As New Label
     Private mlblBatteryLife As New Label
 
+    Public Sub New(ByVal lForm As eFORM)
+        MyBase.New()
+        Dim szErrorMessage As String = ""
+        mtmr = New System.Windows.Forms.Timer
+        If Not InitializeControls(lForm, szErrorMessage) Then
+            ApplicationErrorHandler("OnScreenData", "New", szErrorMessage, True)
+        End If
+    End Sub
+
     ''' <summary>
     ''' Returns False on any exception and passes the message back through szErrorMessage. mtmr is
-    ''' never created in this class, so it must be assigned through Timer first.
+    ''' created by the constructor before this runs.
     ''' </summary>
     Private Function InitializeControls(ByVal lForm As eFORM, ByRef szErrorMessage As String) As Boolean
 

@@ -38,7 +38,7 @@ Public Class RadSqlHelper
         Dim thisLine As String()
         Dim newRow As DataRow
         Dim szAppPath As String = System.io.Path.GetDirectoryName( _
-           System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+           System.Reflection.Assembly.GetExecutingAssembly().Location)
         Dim szfilename As String = "\LocationPrefixes.txt"
         Try
             dat.Columns.Add(New DataColumn("Prefix"))
@@ -98,7 +98,7 @@ Public Class RadSqlHelper
         Dim szPath As String = ""
         Try
             szPath = GetPermanentMemoryPath()
-            If System.IO.File.Exists(szPath & "\KiwiRF.SDF") Then
+            If System.IO.File.Exists(szPath & "\KiwiRF.sdf") Then
                 ' bDatabaseExists is only ever set to True here, so callers must start it at
                 ' False.
                 bDatabaseExists = True
@@ -218,7 +218,7 @@ Public Class RadSqlHelper
     Public Shared Function SaveRFIDDetailsToDevice(ByVal szUser As String, ByVal szMode As String, ByRef szErrorMessage As String) As Boolean
         Dim appendDirectory As Boolean
         Dim szAppPath As String = System.io.Path.GetDirectoryName( _
-       System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+       System.Reflection.Assembly.GetExecutingAssembly().Location)
         Dim szfilename As String = "\RFIDInformation.txt"
         Dim fil As System.IO.FileInfo
         Try
@@ -259,7 +259,7 @@ SaveDone:
     End Function
     Public Shared Function GetCurrentPath() As String
         Dim szAppPath As String = System.io.Path.GetDirectoryName( _
-        System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+        System.Reflection.Assembly.GetExecutingAssembly().Location)
         Return szAppPath
     End Function
     ''' <summary>

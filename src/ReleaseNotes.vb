@@ -36,7 +36,7 @@ Public Class ReleaseNotes
         lst.ShowLines = False
 
         Try
-            Dim apppath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+            Dim apppath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
             ' The notes file is read from the folder holding the executing assembly.
             sw = New StreamReader(apppath & "\ReleaseNotes.txt")
             Do

@@ -12,7 +12,7 @@ Public Class Settings
 #Region "Form Code"
 
     Private mtmrUserTimeout As System.Windows.Forms.Timer
-    Private myMainMenu As MainMenu
+    Private myMainMenu As System.Windows.Forms.MainMenu
 
     Private mbFormIsLoading As Boolean
     Private mbHasBeenResized As Boolean = False
@@ -133,7 +133,7 @@ Public Class Settings
             ' relies on.
             VC5090LocationSettings()
         Else
-            myMainMenu = New MainMenu()
+            myMainMenu = New System.Windows.Forms.MainMenu()
             Me.Menu = myMainMenu
         End If
 
@@ -1515,7 +1515,7 @@ Public Class Settings
 
         Dim szStoragePath As String, iNfo As System.IO.FileInfo
 
-        szStoragePath = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+        szStoragePath = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
 
         Dim szFileName As String
 

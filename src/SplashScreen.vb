@@ -193,7 +193,7 @@ Partial Public Class SplashScreen
 
 
         szPath = GetCurrentPath()
-        szConn = szPath & "\KiwiRf.sdf"
+        szConn = szPath & "\KiwiRF.sdf"
         Try
             OpenDatabase(szConn, szErrorMessage)
         Catch e

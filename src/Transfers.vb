@@ -4,7 +4,7 @@ Public Class Transfers
     Private mbScannerIsSetup As Boolean
     Private mtmrUserTimeout As System.Windows.Forms.Timer
     'Our main menu
-    Private myMainMenu As New MainMenu
+    Private myMainMenu As New System.Windows.Forms.MainMenu
 
     Public Sub New()
         MyBase.New()
@@ -82,7 +82,7 @@ Public Class Transfers
             'We can use a skinny down version of the form
             VC5090Transfers()
         Else
-            myMainMenu = New MainMenu()
+            myMainMenu = New System.Windows.Forms.MainMenu()
             Me.Menu = myMainMenu
             'At the moment this form needs to have a menu so lets create a one for it.
         End If

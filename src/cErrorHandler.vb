@@ -49,10 +49,10 @@ Public Class cErrorHandler
     ''' </summary>
     Public Shared Sub WriteToLog(ByVal szModule As String, _
                                  ByVal szMessage As String, _
-                                 ByVal bPermamentMemory As Boolean)
+                                 Optional ByVal bPermamentMemory As Boolean = True)
         Dim bAppend As Boolean
         ' By default the log goes in the folder that holds the running assembly.
-        Dim szDirectoryPath As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+        Dim szDirectoryPath As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         Dim finfo As IO.FileInfo
         Dim objLogStream As IO.StreamWriter
         Dim szFileName As String = "\ApplicationLog.txt"

@@ -51,9 +51,9 @@ Public Class cLocation
         Dim szSQL As String
         Try
             ' This also sets a global flag as a side effect, so other code reading
-            ' gbUseSELDEZAFirstPallet sees the setting as of this call.
-            gbUseSELDEZAFirstPallet = gobjSetting.IgnoreDatabase
-            If gbUseSELDEZAFirstPallet = True Then
+            ' gbUseZILFirstPallet sees the setting as of this call.
+            gbUseZILFirstPallet = gobjSetting.IgnoreDatabase
+            If gbUseZILFirstPallet = True Then
                 ' With the setting on, rows from every database are considered; otherwise only
                 ' rows tagged with the current gszDatabaseConnection are.
                 szSQL = "SELECT fldLocationID FROM tblLocation " & _
@@ -92,6 +92,33 @@ Public Class cLocation
             rdr = Nothing
         End Try
         Return nID
+    End Function
+
+    ''' <summary>
+    ''' Sends the top-most pending tblLocation record through cRFSend.SendLocation and deletes it
+    ''' when the server took it; bSent tells the caller that a record went. Callers loop, one
+    ''' record per call.
+    ''' </summary>
+    Public Shared Function SendLocationToRF(ByRef cnn As SqlCeConnection, _
+                    ByRef bSent As Boolean, _
+                    ByRef szErrorMessage As String) As Boolean
+        Dim nID As Integer
+        Dim objLocation As cLocation
+        Dim bOkToDelete As Boolean = False
+        Dim bSkipSend As Boolean = False
+
+        bSent = False
+        nID = GetTopMostRecordID(cnn, szErrorMessage)
+        If nID = 0 Then Return True
+
+        objLocation = New cLocation
+        If Not objLocation.OpenRecord(cnn, nID, szErrorMessage) Then Return False
+        If Not cRFSend.SendLocation(objLocation, szErrorMessage, bOkToDelete, bSkipSend) Then Return False
+        If bOkToDelete Then
+            If Not objLocation.Delete(cnn, szErrorMessage) Then Return False
+            bSent = True
+        End If
+        Return True
     End Function
 
     Public Shared Function GetBatchedLocations(ByRef cnn As SqlCeConnection, _

@@ -1,0 +1,8 @@
+''' <summary>
+''' Traffic-light states of LoadoutValidation (mnResult, drawn by picResult_Paint).
+''' </summary>
+Public Enum enumResult
+    kClear
+    kCorrect
+    kError
+End Enum
