@@ -184,7 +184,8 @@ Module BeginEnd
   Public Sub SetupWebService()
     gwebKiwi = New IxnoLor.localhost1.KiwiPpcRf()
     gwebKiwi.Timeout = gobjSetting.WebserviceTimeOut
-    gwebKiwi.Url = gobjSetting.WebserviceUrl
+    ' An empty address (Work Disconnected) keeps the proxy's default; Url refuses an empty URI.
+    If gobjSetting.WebserviceUrl.Length > 0 Then gwebKiwi.Url = gobjSetting.WebserviceUrl
 
     ' The primer's result is discarded. It only makes a first web service call off the calling
     ' thread, and any failure is just logged.

@@ -2,7 +2,8 @@
 ' OpenNETCF), over System.IO.Ports.SerialPort.
 ' "COMn:" opens the device that the environment variable IXNOLOR_COMn names, by default
 ' /dev/ttyS(n-1) (COM1: is /dev/ttyS0); any other name is opened as it is given. So a scanner on a
-' serial port works, and a pseudo-terminal can stand in for it (IXNOLOR_COM1=/dev/pts/3).
+' serial port works, and a pseudo-terminal can stand in for it (IXNOLOR_COM1=/dev/pts/3): Mono's
+' SerialPort will not open a pseudo-terminal, so one is opened as a raw terminal (TerminalDevice).
 ' The settings (Settings, DetailedSettings) are applied when Open is called. Open returns False
 ' when the port cannot be opened.
 ' Mono's SerialPort does not raise its own DataReceived event, so while the port is open a reader
@@ -29,7 +30,8 @@ Namespace OpenNETCF.IO.Serial
         Private ReadOnly mobjSettings As DetailedPortSettings
         Private ReadOnly mobjLock As New Object()
         Private ReadOnly mlstInBuffer As New List(Of Byte)()
-        Private mobjSerialPort As Global.System.IO.Ports.SerialPort
+        ' The open device: a System.IO.Ports.SerialPort, or a TerminalDevice for a pseudo-terminal.
+        Private mobjDevice As Object
         Private mthrReader As Thread
         Private mbStopReader As Boolean
         Private mnRThreshold As Integer = 1
@@ -106,8 +108,10 @@ Namespace OpenNETCF.IO.Serial
 
         Public ReadOnly Property IsOpen() As Boolean
             Get
-                Dim sp As Global.System.IO.Ports.SerialPort = mobjSerialPort
-                Return sp IsNot Nothing AndAlso sp.IsOpen
+                Dim objDevice As Object = mobjDevice
+                If TypeOf objDevice Is TerminalDevice Then Return DirectCast(objDevice, TerminalDevice).IsOpen
+                If TypeOf objDevice Is Global.System.IO.Ports.SerialPort Then Return DirectCast(objDevice, Global.System.IO.Ports.SerialPort).IsOpen
+                Return False
             End Get
         End Property
 
@@ -118,27 +122,40 @@ Namespace OpenNETCF.IO.Serial
         Public Function Open() As Boolean
             If Me.IsOpen Then Return True
 
+            Dim szDevice As String = DevicePath(mszPortName)
+            Dim objDevice As Object = Nothing
             Dim sp As Global.System.IO.Ports.SerialPort = Nothing
             Try
-                sp = New Global.System.IO.Ports.SerialPort(DevicePath(mszPortName))
+                sp = New Global.System.IO.Ports.SerialPort(szDevice)
                 pvteApplySettings(sp)
                 sp.ReadTimeout = READ_TIMEOUT_MS
                 sp.Open()
-            Catch ex As Exception
-                Trace.WriteLine("OpenNETCF.IO.Serial.Port.Open " & mszPortName & ": " & ex.Message)
+                objDevice = sp
+            Catch exSerial As Exception
                 If sp IsNot Nothing Then sp.Dispose()
-                Return False
+                ' A terminal with no modem lines (a pseudo-terminal) is opened without SerialPort.
+                If TypeOf exSerial Is Global.System.IO.IOException Then
+                    Try
+                        objDevice = TerminalDevice.Open(szDevice)
+                    Catch exTerminal As Exception
+                        Trace.WriteLine("OpenNETCF.IO.Serial.Port.Open " & szDevice & ": " & exTerminal.Message)
+                    End Try
+                End If
+                If objDevice Is Nothing Then
+                    Trace.WriteLine("OpenNETCF.IO.Serial.Port.Open " & szDevice & ": " & exSerial.Message)
+                    Return False
+                End If
             End Try
 
             SyncLock mobjLock
                 mlstInBuffer.Clear()
             End SyncLock
-            mobjSerialPort = sp
+            mobjDevice = objDevice
             Volatile.Write(mbStopReader, False)
             mthrReader = New Thread(AddressOf pvteReadLoop)
             mthrReader.IsBackground = True
             mthrReader.Name = "Serial reader " & mszPortName
-            mthrReader.Start(sp)
+            mthrReader.Start(objDevice)
             Return True
         End Function
 
@@ -146,22 +163,28 @@ Namespace OpenNETCF.IO.Serial
         ''' Stops the reader and closes the device. True when the port was open.
         ''' </summary>
         Public Function Close() As Boolean
-            Dim sp As Global.System.IO.Ports.SerialPort = mobjSerialPort
-            If sp Is Nothing Then Return False
+            Dim objDevice As Object = mobjDevice
+            If objDevice Is Nothing Then Return False
 
+            Dim bWasOpen As Boolean = Me.IsOpen
             Volatile.Write(mbStopReader, True)
-            mobjSerialPort = Nothing
-            Dim bWasOpen As Boolean = sp.IsOpen
+            mobjDevice = Nothing
+            Dim thr As Thread = mthrReader
+            mthrReader = Nothing
+            ' The reader stops within one read timeout. A DataReceived handler that closes the port
+            ' runs on the reader itself: no wait then (the reader stops once the handler returns).
+            If thr IsNot Nothing AndAlso thr IsNot Thread.CurrentThread Then thr.Join(2000)
             Try
-                sp.Close()
+                If TypeOf objDevice Is TerminalDevice Then
+                    DirectCast(objDevice, TerminalDevice).Close()
+                Else
+                    Dim sp As Global.System.IO.Ports.SerialPort = DirectCast(objDevice, Global.System.IO.Ports.SerialPort)
+                    sp.Close()
+                    sp.Dispose()
+                End If
             Catch ex As Exception
                 Trace.WriteLine("OpenNETCF.IO.Serial.Port.Close " & mszPortName & ": " & ex.Message)
             End Try
-            Dim thr As Thread = mthrReader
-            mthrReader = Nothing
-            ' A DataReceived handler that closes the port runs on the reader itself: no wait then.
-            If thr IsNot Nothing AndAlso thr IsNot Thread.CurrentThread Then thr.Join(2000)
-            sp.Dispose()
             Return bWasOpen
         End Function
 
@@ -180,9 +203,9 @@ Namespace OpenNETCF.IO.Serial
             If szName.StartsWith("COM", StringComparison.OrdinalIgnoreCase) AndAlso _
                Integer.TryParse(szName.Substring(3), NumberStyles.None, CultureInfo.InvariantCulture, nNumber) AndAlso _
                nNumber >= 1 Then
-                Dim szDevice As String = Environment.GetEnvironmentVariable("IXNOLOR_COM" & nNumber.ToString())
+                Dim szDevice As String = Environment.GetEnvironmentVariable("IXNOLOR_COM" & nNumber.ToString(CultureInfo.InvariantCulture))
                 If Not String.IsNullOrEmpty(szDevice) Then Return szDevice
-                Return "/dev/ttyS" & (nNumber - 1).ToString()
+                Return "/dev/ttyS" & (nNumber - 1).ToString(CultureInfo.InvariantCulture)
             End If
             Return szPortName
         End Function
@@ -223,27 +246,19 @@ Namespace OpenNETCF.IO.Serial
         ''' Runs while the port is open: moves what arrives into the input buffer and raises
         ''' DataReceived when RThreshold bytes are waiting.
         ''' </summary>
-        Private Sub pvteReadLoop(ByVal objPort As Object)
-            Dim sp As Global.System.IO.Ports.SerialPort = DirectCast(objPort, Global.System.IO.Ports.SerialPort)
+        Private Sub pvteReadLoop(ByVal objDevice As Object)
             Dim abChunk(4095) As Byte
 
             Do While Not Volatile.Read(mbStopReader)
                 Dim nRead As Integer
                 Try
-                    nRead = sp.Read(abChunk, 0, abChunk.Length)
-                Catch ex As TimeoutException
-                    Continue Do
+                    nRead = pvteReadChunk(objDevice, abChunk)
                 Catch ex As Exception
-                    If Volatile.Read(mbStopReader) OrElse Not sp.IsOpen Then Exit Do
-                    ' e.g. a pseudo-terminal with no other end yet: try again shortly.
+                    If Volatile.Read(mbStopReader) OrElse Not Me.IsOpen Then Exit Do
                     Thread.Sleep(READ_TIMEOUT_MS)
                     Continue Do
                 End Try
-
-                If nRead <= 0 Then
-                    Thread.Sleep(READ_TIMEOUT_MS)
-                    Continue Do
-                End If
+                If nRead <= 0 Then Continue Do
 
                 Dim bRaise As Boolean
                 SyncLock mobjLock
@@ -264,6 +279,22 @@ Namespace OpenNETCF.IO.Serial
                 End If
             Loop
         End Sub
+
+        ''' <summary>
+        ''' Reads what has come, waiting at most READ_TIMEOUT_MS: the number of bytes, 0 for none.
+        ''' </summary>
+        Private Shared Function pvteReadChunk(ByVal objDevice As Object, ByVal abChunk() As Byte) As Integer
+            If TypeOf objDevice Is TerminalDevice Then
+                Return DirectCast(objDevice, TerminalDevice).Read(abChunk, READ_TIMEOUT_MS)
+            End If
+            Try
+                Dim nRead As Integer = DirectCast(objDevice, Global.System.IO.Ports.SerialPort).Read(abChunk, 0, abChunk.Length)
+                If nRead <= 0 Then Thread.Sleep(READ_TIMEOUT_MS)
+                Return nRead
+            Catch ex As TimeoutException
+                Return 0
+            End Try
+        End Function
 
     End Class
 

@@ -1,6 +1,8 @@
 ' Stands in for OpenNETCF.Win32.Registry, RegistryKey and RegistryValueKind (the device registry
 ' in OpenNETCF), over Microsoft.Win32's registry; under Mono that is Mono's file-backed registry.
-' OpenSubKey gives Nothing for a key that does not exist, as Microsoft.Win32 does.
+' A read-only OpenSubKey gives Nothing for a key that does not exist, as Microsoft.Win32 does; a
+' writable one makes it, since the device keys that the program writes (nls, Time,
+' SOFTWARE\Microsoft\Clock, ControlPanel\SIP) always exist on a device.
 ' Only the members that DeviceDateTime.vb and Sip.vb use are here.
 
 Namespace OpenNETCF.Win32
@@ -45,10 +47,16 @@ Namespace OpenNETCF.Win32
         End Sub
 
         ''' <summary>
-        ''' The sub key, opened for writing when bWritable; Nothing when it does not exist.
+        ''' The sub key, opened (and made if missing) for writing when bWritable; otherwise Nothing
+        ''' when it does not exist.
         ''' </summary>
         Public Function OpenSubKey(ByVal szName As String, ByVal bWritable As Boolean) As RegistryKey
-            Dim objSubKey As Global.Microsoft.Win32.RegistryKey = mobjKey.OpenSubKey(szName, bWritable)
+            Dim objSubKey As Global.Microsoft.Win32.RegistryKey
+            If bWritable Then
+                objSubKey = mobjKey.CreateSubKey(szName)
+            Else
+                objSubKey = mobjKey.OpenSubKey(szName, False)
+            End If
             If objSubKey Is Nothing Then Return Nothing
             Return New RegistryKey(objSubKey)
         End Function

@@ -1,0 +1,50 @@
+' Stands in for the real KiwiPpcRf server (the warehouse's web service that the handheld program
+' calls through src/localhost1, class KiwiPpcRf). This is the service class; its web methods are
+' split by job group into KiwiPpcRfServer.<Group>.vb. Each web method carries the same
+' SoapDocumentMethod attribute, parameter names, types, order and ByRef as the proxy's, so that
+' ASP.NET writes and reads exactly the messages the program sends and expects.
+' Rules of the contract (shared/notes/webservice.md): output strings are "" rather than Nothing,
+' DataSets are sent after AcceptChanges, business errors are False + szErrorMessage, not faults.
+Imports System.Data
+Imports System.Web.Services
+Imports System.Web.Services.Protocols
+
+<WebService([Namespace]:="http://tempuri.org/KiwiPpcRfServer1/KiwiPcRf"), _
+ WebServiceBinding(Name:="KiwiPpcRfSoap", [Namespace]:="http://tempuri.org/KiwiPpcRfServer1/KiwiPcRf")> _
+Partial Public Class KiwiPpcRfServer
+    Inherits System.Web.Services.WebService
+
+    ' --- helpers shared by the method groups; call them inside SyncLock cServerData.SyncRoot ---
+
+    Private Shared Function pvteText(ByVal szValue As String) As String
+        If szValue Is Nothing Then Return ""
+        Return szValue.Trim()
+    End Function
+
+    ' The Databases row of a database Code, or Nothing.
+    Private Shared Function pvteFindDatabase(ByVal szDatabase As String) As DataRow
+        Dim szCode As String = pvteText(szDatabase)
+        For Each odtr As DataRow In cServerData.Data.Tables("Databases").Rows
+            If String.Equals(CStr(odtr("Code")), szCode, StringComparison.OrdinalIgnoreCase) Then
+                Return odtr
+            End If
+        Next
+        Return Nothing
+    End Function
+
+    ' The Users row of a user name (names are matched without regard to case), or Nothing.
+    Private Shared Function pvteFindUser(ByVal szUser As String) As DataRow
+        Dim szName As String = pvteText(szUser)
+        For Each odtr As DataRow In cServerData.Data.Tables("Users").Rows
+            If String.Equals(CStr(odtr("UserName")), szName, StringComparison.OrdinalIgnoreCase) Then
+                Return odtr
+            End If
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Function pvteUnknownDatabase(ByVal szDatabase As String) As String
+        Return "Database '" & pvteText(szDatabase) & "' is not known to the server."
+    End Function
+
+End Class
