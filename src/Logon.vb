@@ -149,7 +149,7 @@ Partial Public Class Logon
         prgLocations.Location = thePoint
 
     End Sub
-    Public Function FormIsValid(ByVal szErrormessage As String) As Boolean
+    Public Function FormIsValid(ByRef szErrormessage As String) As Boolean
         'check a last of the form elements and verify that they constain a proper entry
 
         If UCase(Mid(Me.lstConnections.Text, 1, 5)) = "DALVATRO" Then

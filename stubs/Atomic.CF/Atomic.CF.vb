@@ -1,6 +1,7 @@
 ' Stand-in for Atomic.CF.dll, the RF-coverage monitor on the handheld (Atomic.CF.Network).
-' Here "in RF coverage" means: a network interface other than loopback is up
-' (System.Net.NetworkInformation). Network polls that test at the interval its constructor gives
+' Here "in RF coverage" means: the network interface that the environment variable
+' IXNOLOR_RF_ADAPTER names (the device's radio), or when it is unset any interface other than
+' loopback, is up (System.Net.NetworkInformation). Network polls that test at the interval its constructor gives
 ' and raises NetworkConnected on each change; the Shared Connected and the instance IsConnected
 ' make the same test when asked.
 ' The event is raised through the SynchronizationContext of the thread that made the Network (the
@@ -109,8 +110,10 @@ Namespace Atomic.CF
 
         Private Shared Function pvteTestConnected() As Boolean
             Try
+                Dim szAdapter As String = Environment.GetEnvironmentVariable("IXNOLOR_RF_ADAPTER")
                 For Each objInterface As NetworkInterface In NetworkInterface.GetAllNetworkInterfaces()
                     If objInterface.NetworkInterfaceType <> NetworkInterfaceType.Loopback AndAlso
+                       (String.IsNullOrEmpty(szAdapter) OrElse objInterface.Name = szAdapter) AndAlso
                        objInterface.OperationalStatus = OperationalStatus.Up Then
                         Return True
                     End If

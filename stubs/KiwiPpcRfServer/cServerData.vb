@@ -1,5 +1,6 @@
 ' Stands in for the real KiwiPpcRf server: the server's data. A DataSet read from the working copy
-' of KiwiPpcRfServerData.xml (the shipped file holds its schema and first data) and written back
+' of the shipped data (KiwiPpcRfServerData.xml and the job groups' KiwiPpcRfServerData.*.xml,
+' each with its schema, merged) and written back
 ' there after every change, so that later calls, and a restarted web application, see the change.
 ' The working folder comes from the host (application-domain value "KiwiPpcRfServer.WorkFolder");
 ' without it <site>/work is used. The shipped file itself is never written.
@@ -39,11 +40,19 @@ Friend NotInheritable Class cServerData
         Get
             If mdstData Is Nothing Then
                 Dim szWorkFile As String = Path.Combine(WorkFolder, DATA_FILE_NAME)
-                If Not File.Exists(szWorkFile) Then
-                    File.Copy(Path.Combine(HttpRuntime.AppDomainAppPath, DATA_FILE_NAME), szWorkFile)
-                End If
                 Dim dst As New DataSet()
-                dst.ReadXml(szWorkFile, XmlReadMode.ReadSchema)
+                If File.Exists(szWorkFile) Then
+                    dst.ReadXml(szWorkFile, XmlReadMode.ReadSchema)
+                Else
+                    ' KiwiPpcRfServerData.xml and the job groups' KiwiPpcRfServerData.*.xml, merged.
+                    Dim szFiles() As String = Directory.GetFiles(HttpRuntime.AppDomainAppPath, "KiwiPpcRfServerData*.xml")
+                    Array.Sort(szFiles, StringComparer.Ordinal)
+                    For Each szFile As String In szFiles
+                        Dim dstPart As New DataSet()
+                        dstPart.ReadXml(szFile, XmlReadMode.ReadSchema)
+                        dst.Merge(dstPart, False, MissingSchemaAction.Add)
+                    Next
+                                    End If
                 dst.AcceptChanges()
                 mdstData = dst
             End If

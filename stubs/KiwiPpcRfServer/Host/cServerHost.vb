@@ -32,7 +32,8 @@ Public Class cServerHost
         Try
             Directory.CreateDirectory(szWorkFolder)
             If bFreshData Then
-                File.Copy(Path.Combine(mszSitePath, DATA_FILE_NAME), Path.Combine(szWorkFolder, DATA_FILE_NAME), True)
+                ' The service builds a fresh working copy from the shipped data files.
+                File.Delete(Path.Combine(szWorkFolder, DATA_FILE_NAME))
             End If
         Catch
             mlsnListener.Close()
