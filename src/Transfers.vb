@@ -236,7 +236,7 @@ Public Class Transfers
         If CBool(gobjSetting.UserTimeout) Then
             mtmrUserTimeout.Enabled = True
         End If
-        Me.Close()
+        Me.Hide()
     End Sub
 
     Private Sub btnPallets_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
