@@ -86,6 +86,23 @@ Public Class PalletOperationTests
         End Using
     End Sub
 
+    ' An unknown reference; on the External reference T7002 (its one pallet listed) a pallet
+    ' number that is not 8 characters and a pallet already on a transfer.
+    <Theory>
+    <InlineData("T7999", False, "", "Transfer Reference T7999 (INT) was not found.", "0")>
+    <InlineData("T7002", True, "0007100", "Please enter a valid Pallet Number", "1")>
+    <InlineData("T7002", True, "00071003", "Pallet 00071003 is already on transfer T7002 (EKP).", "1")>
+    Public Sub PalletTransferRefusesWhatItCannotAdd(ByVal szRef As String, ByVal bExternal As Boolean, ByVal szPallet As String, ByVal szMessage As String, ByVal szCount As String)
+        Dim frm As Transfers = pvteOpen(Of Transfers)("cmdCoolstoreTransfer")
+        Using objDialogs As New cDialogs()
+            TestSetup.Control(Of RadioButton)(frm, "radExternal").Checked = bExternal
+            pvteEnter(frm, "txtTransferRef", szRef)
+            If szPallet.Length > 0 Then pvteEnter(frm, "txtPalletNumber", szPallet)
+            Assert.Equal(szMessage, objDialogs.Text)
+            Assert.Equal(szCount, pvteText(frm, "lblTotalPalletCount"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub RepackOnAddsPacksToThePallet()
         Dim frm As RepackReplace = pvteOpen(Of RepackReplace)("cmdRepackOn")
