@@ -1,0 +1,183 @@
+' Stands in for the real KiwiPpcRf server: the methods of the Locations jobs (cRFSend.vb through
+' cLocation.SendLocationToRF, and CoolstoreLoadPlan.vb): a pallet's move to a new location, kept
+' in the pallet's own Pallets row (Room, Row, Level = height, Position = column), and the
+' coolstore load plan of the rows a pallet may go to (room priorities in RoomLoadPriority).
+Imports System.Data
+Imports System.Web.Services
+Imports System.Web.Services.Protocols
+
+Partial Public Class KiwiPpcRfServer
+
+    ' The item (8-digit pallet, or a 20-character label whose characters 13-20 are the pallet) is
+    ' moved to room/row/column/height of the database, checked against its Rows: the room must
+    ' have rows, a given row must be one of the room's, a column at most MaxPosition, a height one
+    ' of the row's levels. Out: szStore as sent. False (pallet kept on the device) otherwise.
+    <WebMethod(), System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/KiwiPpcRfServer1/KiwiPcRf/ProcessLocation", RequestNamespace:="http://tempuri.org/KiwiPpcRfServer1/KiwiPcRf", ResponseNamespace:="http://tempuri.org/KiwiPpcRfServer1/KiwiPcRf", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)> _
+    Public Function ProcessLocation(ByVal szUser As String, ByVal szDatabase As String, ByVal szPalletNumber As String, ByRef szStore As String, ByVal szRoom As String, ByVal szRow As String, ByVal szColumn As String, ByVal szHeight As String, ByVal dLocationDateTime As Date, ByVal szTransactionType As String, ByRef szErrorMessage As String) As Boolean
+        Dim szRoomCode As String = pvteText(szRoom)
+        Dim szRowCode As String = pvteText(szRow)
+        Dim szColumnCode As String = pvteText(szColumn)
+        Dim szHeightCode As String = pvteText(szHeight)
+        szStore = pvteText(szStore)
+        szErrorMessage = ""
+
+        SyncLock cServerData.SyncRoot
+            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
+            If odtrDatabase Is Nothing Then
+                szErrorMessage = pvteUnknownDatabase(szDatabase)
+                Return False
+            End If
+            Dim odtrPallet As DataRow = pvteFindPallet(odtrDatabase, szPalletNumber)
+            If odtrPallet Is Nothing Then
+                szErrorMessage = "Pallet '" & pvteText(szPalletNumber) & "' is not known to the server."
+                Return False
+            End If
+
+            Dim odtrRow As DataRow = Nothing
+            Dim szRoomFound As String = Nothing
+            For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "Rows")
+                If String.Equals(pvteField(odtr, "Room"), szRoomCode, StringComparison.OrdinalIgnoreCase) Then
+                    szRoomFound = pvteField(odtr, "Room")
+                    If String.Equals(pvteField(odtr, "Row"), szRowCode, StringComparison.OrdinalIgnoreCase) Then odtrRow = odtr
+                End If
+            Next
+            If szRoomFound Is Nothing Then
+                szErrorMessage = "Room '" & szRoomCode & "' is not known to the server."
+                Return False
+            End If
+            If szRowCode.Length > 0 AndAlso odtrRow Is Nothing Then
+                szErrorMessage = "Row '" & szRowCode & "' is not in room '" & szRoomCode & "'."
+                Return False
+            End If
+            If odtrRow IsNot Nothing AndAlso szColumnCode.Length > 0 AndAlso _
+               (Not IsNumeric(szColumnCode) OrElse Val(szColumnCode) < 1 OrElse Val(szColumnCode) > CInt(odtrRow("MaxPosition"))) Then
+                szErrorMessage = "Column '" & szColumnCode & "' is not in row '" & szRowCode & "' (1 to " & CStr(odtrRow("MaxPosition")) & ")."
+                Return False
+            End If
+            If odtrRow IsNot Nothing AndAlso szHeightCode.Length > 0 AndAlso _
+               Array.IndexOf(pvteLevels(odtrRow), szHeightCode.ToUpperInvariant()) < 0 Then
+                szErrorMessage = "Height '" & szHeightCode & "' is not a level of row '" & szRowCode & "'."
+                Return False
+            End If
+
+            odtrPallet("Room") = szRoomFound
+            odtrPallet("Row") = If(odtrRow Is Nothing, "", pvteField(odtrRow, "Row"))
+            odtrPallet("Level") = szHeightCode.ToUpperInvariant()
+            odtrPallet("Position") = szColumnCode
+            cServerData.Save()
+        End SyncLock
+
+        Return True
+    End Function
+
+    ' szFilters = "<pallet>[,VARIETY][,SIZE][,PACKTYPE][,DRYMATTR][,PALLETBASE]". One row per rack
+    ' row of the database with free places (UseLevel x MaxPosition less the pallets in it), other
+    ' than rows holding a pallet that differs from this one in a checked Variety, Size or Pack
+    ' type (DRYMATTR and PALLETBASE are not kept here): csroom, row, locavailable, mixedpallets
+    ' (pallets that differ in any of the three), roomloadpriority = the room's RoomLoadPriority
+    ' ("2" open where none is set), or "1" preferred where the row holds only matching pallets.
+    <WebMethod(), System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/KiwiPpcRfServer1/KiwiPcRf/GetCoolstoreLoadPlanData", RequestNamespace:="http://tempuri.org/KiwiPpcRfServer1/KiwiPcRf", ResponseNamespace:="http://tempuri.org/KiwiPpcRfServer1/KiwiPcRf", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)> _
+    Public Function GetCoolstoreLoadPlanData(ByVal szUser As String, ByVal szDatabase As String, ByRef dst As System.Data.DataSet, ByVal szFilters As String, ByRef szErrorMessage As String) As Boolean
+        Dim dstPlan As New DataSet()
+        Dim tbl As DataTable = dstPlan.Tables.Add("LoadPlan")
+        tbl.Columns.Add("csroom", GetType(String))
+        tbl.Columns.Add("row", GetType(String))
+        tbl.Columns.Add("locavailable", GetType(Integer))
+        tbl.Columns.Add("mixedpallets", GetType(Integer))
+        tbl.Columns.Add("roomloadpriority", GetType(String))
+        dstPlan.AcceptChanges()
+        dst = dstPlan
+        szErrorMessage = ""
+
+        Dim szFields() As String = pvteText(szFilters).ToUpperInvariant().Split(","c)
+        Dim szChecked As New List(Of String)
+        For Each szField As String In szFields
+            Select Case szField.Trim()
+                Case "VARIETY" : szChecked.Add("Variety")
+                Case "SIZE" : szChecked.Add("Size")
+                Case "PACKTYPE" : szChecked.Add("PackType")
+            End Select
+        Next
+
+        SyncLock cServerData.SyncRoot
+            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
+            If odtrDatabase Is Nothing Then
+                szErrorMessage = pvteUnknownDatabase(szDatabase)
+                Return False
+            End If
+            Dim odtrPallet As DataRow = pvteFindPallet(odtrDatabase, szFields(0))
+            If odtrPallet Is Nothing Then
+                szErrorMessage = "Pallet '" & szFields(0).Trim() & "' is not known to the server."
+                Return False
+            End If
+
+            For Each odtrRow As DataRow In pvteDatabaseRows(odtrDatabase, "Rows")
+                Dim nPallets As Integer = 0
+                Dim nMixed As Integer = 0
+                Dim bExcluded As Boolean = False
+                For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "Pallets")
+                    If odtr Is odtrPallet OrElse _
+                       Not String.Equals(pvteField(odtr, "Room"), pvteField(odtrRow, "Room"), StringComparison.OrdinalIgnoreCase) OrElse _
+                       Not String.Equals(pvteField(odtr, "Row"), pvteField(odtrRow, "Row"), StringComparison.OrdinalIgnoreCase) Then Continue For
+                    nPallets += 1
+                    If Not pvteSameFruit(odtr, odtrPallet, New String() {"Variety", "Size", "PackType"}) Then nMixed += 1
+                    If Not pvteSameFruit(odtr, odtrPallet, szChecked.ToArray()) Then bExcluded = True
+                Next
+                Dim nFree As Integer = CInt(odtrRow("UseLevel")) * CInt(odtrRow("MaxPosition")) - nPallets
+                If bExcluded OrElse nFree <= 0 Then Continue For
+
+                Dim szPriority As String = "2"
+                For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "RoomLoadPriority")
+                    If String.Equals(pvteField(odtr, "Room"), pvteField(odtrRow, "Room"), StringComparison.OrdinalIgnoreCase) Then szPriority = pvteField(odtr, "Priority")
+                Next
+                If szPriority <> "3" AndAlso nPallets > 0 AndAlso nMixed = 0 Then szPriority = "1"
+                tbl.Rows.Add(CStr(odtrRow("Room")), CStr(odtrRow("Row")), nFree, nMixed, szPriority)
+            Next
+        End SyncLock
+
+        dstPlan.AcceptChanges()
+        Return True
+    End Function
+
+    ' The rows of a table (with a Database column) that belong to the database.
+    Private Shared Function pvteDatabaseRows(ByVal odtrDatabase As DataRow, ByVal szTable As String) As List(Of DataRow)
+        Dim colRows As New List(Of DataRow)
+        If Not cServerData.Data.Tables.Contains(szTable) Then Return colRows
+        For Each odtr As DataRow In cServerData.Data.Tables(szTable).Rows
+            If String.Equals(CStr(odtr("Database")), CStr(odtrDatabase("Code")), StringComparison.OrdinalIgnoreCase) Then colRows.Add(odtr)
+        Next
+        Return colRows
+    End Function
+
+    ' The Pallets row of the database for an 8-digit pallet or a 20-character label, or Nothing.
+    Private Shared Function pvteFindPallet(ByVal odtrDatabase As DataRow, ByVal szItem As String) As DataRow
+        Dim szPallet As String = pvteText(szItem)
+        If szPallet.Length = 20 Then szPallet = szPallet.Substring(12, 8)
+        For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "Pallets")
+            If String.Equals(pvteField(odtr, "Pallet"), szPallet, StringComparison.OrdinalIgnoreCase) Then Return odtr
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Function pvteLevels(ByVal odtrRow As DataRow) As String()
+        Dim colLevels As New List(Of String)
+        For Each szColumn As String In New String() {"LevelTop", "LevelMiddle", "LevelBottom"}
+            If pvteField(odtrRow, szColumn).Length > 0 Then colLevels.Add(pvteField(odtrRow, szColumn).ToUpperInvariant())
+        Next
+        Return colLevels.ToArray()
+    End Function
+
+    ' A column's text, "" for a null.
+    Private Shared Function pvteField(ByVal odtr As DataRow, ByVal szColumn As String) As String
+        If odtr.IsNull(szColumn) Then Return ""
+        Return CStr(odtr(szColumn))
+    End Function
+
+    Private Shared Function pvteSameFruit(ByVal odtrA As DataRow, ByVal odtrB As DataRow, ByVal szColumns() As String) As Boolean
+        For Each szColumn As String In szColumns
+            If Not String.Equals(pvteField(odtrA, szColumn), pvteField(odtrB, szColumn), StringComparison.OrdinalIgnoreCase) Then Return False
+        Next
+        Return True
+    End Function
+
+End Class
