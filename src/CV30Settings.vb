@@ -866,6 +866,7 @@ Public Class CV30Settings
         If gobjSetting.UserTimeout Then
             mtmrUserTimeout.Enabled = True
         End If
+        If gobjSetting.AutoExportLocations Then SetupAutoRf()
     End Sub
 
     ''' <summary>

@@ -85,10 +85,10 @@ Public Class CoolstoreLoadPlan
         objLocationSettings = Nothing
         Me.Show()
 
-        ' Reads the DataGrid's private vertical scroll bar by its field name. grd_Paint needs its
-        ' Value as the first visible row, and vsb_ValueChanged repaints on scroll. If the field is
-        ' not found, GetField returns Nothing and this line throws.
-        vsb = DirectCast(grd.GetType().GetField("m_sbVert", BindingFlags.GetField Or BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(grd), VScrollBar)
+        ' Reads the DataGrid's private vertical scroll bar by its field name (m_sbVert on the
+        ' Compact Framework, vert_scrollbar on Mono). grd_Paint needs its Value as the first
+        ' visible row, and vsb_ValueChanged repaints on scroll.
+        vsb = DirectCast(If(grd.GetType().GetField("m_sbVert", BindingFlags.GetField Or BindingFlags.Instance Or BindingFlags.NonPublic), grd.GetType().GetField("vert_scrollbar", BindingFlags.GetField Or BindingFlags.Instance Or BindingFlags.NonPublic)).GetValue(grd), VScrollBar)
         AddHandler gobjEvents.evtSendMessage, AddressOf pvteGlobalEventOccured
         'Get icon counter and update
         cmdSend.Text = RadSqlHelper.GetLocationRecordCount(gcnn).ToString
@@ -527,13 +527,14 @@ Public Class CoolstoreLoadPlan
                     End If
                 End If
             Next
+            gobjEvents.SendMessage(cObjectEvents.eMessageClass.RFSend, cObjectEvents.eMessageType.Completed, Nothing)
             BeginEnd.SetupTimer()
         Catch ex As Exception
             MsgBox("cmdSend_Click :" & ex.Message)
         Finally
             Cursor.Current = Cursors.Default
-            ' Re-enabled whatever count remains. The counter text refreshes only when a Completed
-            ' event arrives.
+            ' Re-enabled whatever count remains. The counter text refreshes when the Completed
+            ' event sent after the loop arrives.
             cmdSend.Enabled = True
         End Try
 

@@ -1995,6 +1995,7 @@ Public Class Location
                 End If
             Next i
 
+            gobjEvents.SendMessage(cObjectEvents.eMessageClass.RFSend, cObjectEvents.eMessageType.Completed, Nothing)
             SetupTimer()
 
         Catch MyException As Exception

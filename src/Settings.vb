@@ -1117,11 +1117,12 @@ Public Class Settings
 
         ' Save, Cancel, Esc and Closing all come here. The timer restarts only when the user
         ' timeout setting is on. The form is hidden, not disposed, so OpenForm can run again on
-        ' the same instance.
+        ' the same instance. MainMenu stopped the auto RF send before opening this form.
         If gobjSetting IsNot Nothing Then
             If gobjSetting.UserTimeout Then
                 mtmrUserTimeout.Enabled = True
             End If
+            If gobjSetting.AutoExportLocations Then SetupAutoRf()
         End If
 
     End Sub

@@ -97,7 +97,8 @@ Public Class cLocation
     ''' <summary>
     ''' Sends the top-most pending tblLocation record through cRFSend.SendLocation and deletes it
     ''' when the server took it; bSent tells the caller that a record went. Callers loop, one
-    ''' record per call.
+    ''' record per call. The forms' status square hears Sent, Skip or ErrorHasOccured (with the
+    ''' server's text).
     ''' </summary>
     Public Shared Function SendLocationToRF(ByRef cnn As SqlCeConnection, _
                     ByRef bSent As Boolean, _
@@ -114,9 +115,14 @@ Public Class cLocation
         objLocation = New cLocation
         If Not objLocation.OpenRecord(cnn, nID, szErrorMessage) Then Return False
         If Not cRFSend.SendLocation(objLocation, szErrorMessage, bOkToDelete, bSkipSend) Then Return False
-        If bOkToDelete Then
+        If bSkipSend Then
+            gobjEvents.SendMessage(cObjectEvents.eMessageClass.RFSend, cObjectEvents.eMessageType.Skip, Nothing)
+        ElseIf bOkToDelete Then
             If Not objLocation.Delete(cnn, szErrorMessage) Then Return False
             bSent = True
+            gobjEvents.SendMessage(cObjectEvents.eMessageClass.RFSend, cObjectEvents.eMessageType.Sent, Nothing)
+        Else
+            gobjEvents.SendMessage(cObjectEvents.eMessageClass.RFSend, cObjectEvents.eMessageType.ErrorHasOccured, szErrorMessage)
         End If
         Return True
     End Function
