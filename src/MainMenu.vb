@@ -1083,7 +1083,7 @@ Public Class MainMenu
                 End If
             Case CChar(CStr(eControlKeypress.CK_EnvelopeValidation))
                 If cmdLoadoutsValidation.Enabled Then
-                    pvteOpenLoadouts()
+                    pvteOpenLoadoutValidation()
                 End If
             Case CChar(CStr(eControlKeypress.CK_OrderValidation))
                 If btnOrder.Enabled Then
