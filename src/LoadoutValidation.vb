@@ -72,12 +72,14 @@ Public Class LoadoutValidation
 
         Dim myPropertyInfo As System.Reflection.FieldInfo
         ' Reads the DataGrid's non-public scrollbar fields by name so their ValueChanged events
-        ' can be handled below. This depends on the framework keeping the names "m_sbVert" and
-        ' "m_sbHorz".
+        ' can be handled below: "m_sbVert" and "m_sbHorz" on the Compact Framework,
+        ' "vert_scrollbar" and "horiz_scrollbar" on Mono.
         myPropertyInfo = Me.grdPallets.GetType.GetField("m_sbVert", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.GetField)
+        If myPropertyInfo Is Nothing Then myPropertyInfo = Me.grdPallets.GetType.GetField("vert_scrollbar", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.GetField)
         vsb = CType(myPropertyInfo.GetValue(grdPallets), VScrollBar)
 
         myPropertyInfo = Me.grdPallets.GetType.GetField("m_sbHorz", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.GetField)
+        If myPropertyInfo Is Nothing Then myPropertyInfo = Me.grdPallets.GetType.GetField("horiz_scrollbar", System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.GetField)
         hsb = CType(myPropertyInfo.GetValue(grdPallets), HScrollBar)
 
         Me.Show()
