@@ -19,17 +19,17 @@ Public Class SignatureControl
         Dim EndX As Integer
         Dim EndY As Integer
     End Structure
-    Private ptsDriver As ArrayList
-    Private ptsPrepared As ArrayList
-    Private ptsPIPS As ArrayList
+    Private ptsDriver As New ArrayList
+    Private ptsPrepared As New ArrayList
+    Private ptsPIPS As New ArrayList
     Private BackGroundImage As Bitmap
     Private GraphicsHandle As Graphics
-    Private SignaturePen As Pen
+    Private SignaturePen As New Pen(Color.Black)
     Private LastMouseCoordinates As Point
     Private CaptureMouseCoordinates As Boolean
     Private AppPath As String
     Private ImageFileName As String
-    Private Delimiter As String
+    Private Delimiter As String = ","
 
     Private mbSignatureType As eSignatureType
     Property SignatureType() As eSignatureType
