@@ -149,6 +149,7 @@ Public Class Container
         Else
             MsgBox("Please go back into RF range and get Masterdata.", MsgBoxStyle.Exclamation, "No Masterdata")
             Me.CloseForm()
+            Exit Sub
         End If
 
         '----------------------------------------------------------------
@@ -230,6 +231,10 @@ Public Class Container
 
         Try
             Try
+                ' The trucks downloaded replace those kept from an earlier download.
+                mycmd = cnn.CreateCommand
+                mycmd.CommandText = "DELETE FROM tblContainerTruck"
+                mycmd.ExecuteNonQuery()
 
                 For Each rw In dat.Rows
                     mycmd = cnn.CreateCommand
