@@ -523,11 +523,12 @@ Public Class MelnoTiaLoadouts
         Catch ex As Exception
 
 
-            ' Only an exception message containing "ProtocolError" after its first character
-            ' offers a re-login. IndexOf returns 0 for a match at the very start, and that case
-            ' falls to the generic handler.
+            ' Only a protocol error offers a re-login: an exception message containing
+            ' "ProtocolError" after its first character (IndexOf returns 0 for a match at the very
+            ' start, and that case falls to the generic handler), or, where the message does not
+            ' name it (Mono), a WebException of status ProtocolError.
             Dim szMessage As String = "ProtocolError"
-            If ex.Message.IndexOf(szMessage) > 0 Then
+            If ex.Message.IndexOf(szMessage) > 0 OrElse (TypeOf ex Is System.Net.WebException AndAlso CType(ex, System.Net.WebException).Status = System.Net.WebExceptionStatus.ProtocolError) Then
 
                 Dim szMssg As String = "Protocol Error - Jalrolor Timeout" & vbCrLf & vbCrLf & "Do you wish to re-login?"
                 Dim szProtocolError = "Protocol Error"
