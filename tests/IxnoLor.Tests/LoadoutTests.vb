@@ -130,6 +130,7 @@ Public Class LoadoutTests
     <Fact>
     Public Sub EnvelopeValidationOpensFromKey8AndChecksPalletsWithTheTrafficLight()
         Dim frmMenu As MainMenu = pvteLogOn()
+        BeginEnd.gobjSetting.SendPalletWhenLoadingOutByEnvelope = True
         Using objDialogs As New cDialogs()
             TestSetup.Invoke(frmMenu, "MainMenu_KeyPress", Nothing, New KeyPressEventArgs("8"c))
             Dim frm As LoadoutValidation = TestSetup.OpenForm(Of LoadoutValidation)()
@@ -142,6 +143,7 @@ Public Class LoadoutTests
 
             pvteType(frm, "txtPalletNumber", "00081005", ChrW(13))
             Assert.Equal(CInt(enumResult.kCorrect), TestSetup.Control(Of Integer)(frm, "mnResult"))
+            Assert.Equal("00081005", pvteServerTable("EnvelopePallets").Select("Validated").Single()("Pallet"))
             ' A pallet the envelope lists as not ok counts as not on it.
             pvteType(frm, "txtPalletNumber", "00081007", ChrW(13))
             Assert.Equal(CInt(enumResult.kError), TestSetup.Control(Of Integer)(frm, "mnResult"))
