@@ -729,6 +729,7 @@ Public Class CV30PalletEnquiry
         Me.Order = ""
         Me.PreLoad = ""
         Me.StoreChar = ""
+        Me.lblmatInd.Text = ""
     End Sub
 
     ''' <summary>

@@ -637,6 +637,7 @@ Public Class PalletEnquiry
         Me.GrowingMethod = ""
         Me.BlockedHolds = ""
         Me.MarketHolds = ""
+        Me.InternalHolds = ""
         Me.Brand = ""
         Me.PackIso = ""
         Me.PackedPacks = ""
@@ -660,6 +661,9 @@ Public Class PalletEnquiry
         Me.lblGLOKUntilISO.Text = ""
         Me.lblGLPackISO.Text = ""
         Me.lblGLStoreChar.Text = ""
+        Me.lblGLMatArea.Text = ""
+        Me.lblGLProtocol.Text = ""
+        Me.lblmatInd.Text = ""
         Me.lblPreAllocated.Text = String.Empty
         Me.lblEnvelope.Text = String.Empty
         Try

@@ -623,6 +623,7 @@ Partial Public Class WinCEPalletEnquiry
 
         BlockedHolds = ""
         MarketHolds = ""
+        InternalHolds = ""
         Brand = ""
         PackIso = ""
         PackedPacks = ""
@@ -647,6 +648,9 @@ Partial Public Class WinCEPalletEnquiry
         lblGLOKUntilISO.Text = ""
         lblGLPackISO.Text = ""
         lblGLStoreChar.Text = ""
+        lblGLMatArea.Text = ""
+        lblGLProtocol.Text = ""
+        lblmatInd.Text = ""
 
         lblPreAllocated.Text = String.Empty
         lblEnvelope.Text = String.Empty
