@@ -469,7 +469,7 @@ Partial Public Class RepackDelete
    ''' Dropping the reference means the next enquiry creates a new form. Scanner handlers are added
    ''' back before this form is shown again.
    ''' </summary>
-   Private Sub mfrmPalletEnquiry_Close_Form() Handles mfrmPalletEnquiry.Close_Form
+   Private Sub mfrmPalletEnquiry_Close_Form() Handles mfrmPalletEnquiry.Close_Form, mfrmWinCEPalletEnquiry.Close_Form
       mfrmPalletEnquiry = Nothing
       pvteSetupScanner()
       Me.Show()

@@ -434,7 +434,7 @@ Partial Public Class RepackReplace
     Private WithEvents mfrmWinCEPalletEnquiry As WinCEPalletEnquiry
 #End Region
 
-    Private Sub mfrmPalletEnquiry_Close_Form() Handles mfrmPalletEnquiry.Close_Form
+    Private Sub mfrmPalletEnquiry_Close_Form() Handles mfrmPalletEnquiry.Close_Form, mfrmWinCEPalletEnquiry.Close_Form
         ' Dropping the reference makes the next enquiry create a fresh form.
         mfrmPalletEnquiry = Nothing
         ' Scanners are rehooked when the enquiry closes, matching the unhook made before it
