@@ -64,6 +64,21 @@ Partial Public Class KiwiPpcRfServer
             odtrPallet("Row") = If(odtrRow Is Nothing, "", pvteField(odtrRow, "Row"))
             odtrPallet("Level") = szHeightCode.ToUpperInvariant()
             odtrPallet("Position") = szColumnCode
+            ' The move, for the pallet's last transactions (GetLastTenTransactions).
+            Dim tblMoves As DataTable = cServerData.Data.Tables("PalletMovements")
+            If tblMoves IsNot Nothing Then
+                Dim odtrMove As DataRow = tblMoves.NewRow()
+                odtrMove("Database") = odtrPallet("Database")
+                odtrMove("Pallet") = odtrPallet("Pallet")
+                odtrMove("Room") = odtrPallet("Room")
+                odtrMove("Row") = odtrPallet("Row")
+                odtrMove("Level") = odtrPallet("Level")
+                odtrMove("Position") = szColumnCode
+                odtrMove("Moved") = dLocationDateTime
+                odtrMove("UserName") = szUser
+                odtrMove("Mode") = "RF"
+                tblMoves.Rows.Add(odtrMove)
+            End If
             cServerData.Save()
         End SyncLock
 

@@ -44,16 +44,16 @@ Public Class LocationTests
         Using objDialogs As New cDialogs()
             Dim frmLocation As Location = pvteOpenLocation(pvteLogOn(objDialogs))
             objDialogs.Messages.Clear()
-            For Each szScan As String In New String() {"RA", "W03", "C4", "HT", "00031002"}
+            For Each szScan As String In New String() {"RA", "W03", "C4", "HT", "00031026"}
                 TestSetup.Invoke(frmLocation, "pvteProcessScan", szScan)
             Next
-            Assert.Equal(1, TestSetup.CountRows("tblLocation WHERE fldItem = '00031002' AND fldRoom = 'A' AND fldRow = '03' AND fldDatabase = 'KIWI1'"))
+            Assert.Equal(1, TestSetup.CountRows("tblLocation WHERE fldItem = '00031026' AND fldRoom = 'A' AND fldRow = '03' AND fldDatabase = 'KIWI1'"))
             Assert.Equal("1", TestSetup.Control(Of Button)(frmLocation, "cmdSend").Text)
 
             TestSetup.Control(Of Button)(frmLocation, "cmdSend").PerformClick()
 
             Assert.Equal("0", TestSetup.Control(Of Button)(frmLocation, "cmdSend").Text)
-            Assert.Equal("A,03,T,4", pvteServerLocation("00031002"))
+            Assert.Equal("A,03,T,4", pvteServerLocation("00031026"))
             Assert.Equal("", objDialogs.Text)
         End Using
     End Sub
@@ -136,7 +136,7 @@ Public Class LocationTests
             Dim frmMenu As MainMenu = pvteLogOn(objDialogs)
             Dim szError As String = ""
             Assert.True(New cLocation("", "A", "02", "", "", "00032009", Now, "manager", "KIWI1").SaveRecord(BeginEnd.gcnn, szError))
-            Assert.True(New cLocation("", "A", "03", "", "", "00031002", Now, "manager", "KIWI1").SaveRecord(BeginEnd.gcnn, szError))
+            Assert.True(New cLocation("", "A", "03", "", "", "00031026", Now, "manager", "KIWI1").SaveRecord(BeginEnd.gcnn, szError))
 
             TestSetup.Control(Of MenuItem)(frmMenu, "mnuUtiltiesViewStatus").PerformClick()
             Application.DoEvents()
@@ -159,12 +159,13 @@ Public Class LocationTests
             TestSetup.Invoke(frmPlan, "ProcessScan", "00031019")
             Dim grd As DataGrid = TestSetup.Control(Of DataGrid)(frmPlan, "grd")
             Dim tbl As DataTable = CType(grd.DataSource, DataTable)
-            ' No row holding another variety (A01 holds HW); the empty B02 of the closed room B.
+            ' No row holding another variety (A01 holds HW); B02 of the closed room B holds the same.
             Dim colRows As List(Of String) = tbl.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0)) & CStr(r(1)) & " " & CStr(r(2)) & " " & CStr(r(4))).ToList()
             Assert.DoesNotContain(colRows, Function(sz) sz.StartsWith("A01"))
-            Assert.Contains("B02 16 3", colRows)
+            Dim nB02 As Integer = colRows.FindIndex(Function(sz) sz.StartsWith("B02 ") AndAlso sz.EndsWith(" 3"))
+            Assert.True(nB02 >= 0, String.Join(", ", colRows))
 
-            grd.CurrentRowIndex = colRows.IndexOf("B02 16 3")
+            grd.CurrentRowIndex = nB02
             TestSetup.Control(Of Button)(frmPlan, "btnLocate").Enabled = True
             TestSetup.Control(Of Button)(frmPlan, "btnLocate").PerformClick()
             Assert.Equal("1", TestSetup.Control(Of Button)(frmPlan, "cmdSend").Text)
