@@ -466,6 +466,7 @@ Public Class ApplicationSettings
         Else
             RaiseEvent ApplicationSettingsClose()
             If CBool(gobjSetting.UserTimeout) Then
+                mtmrUserTimeout.Interval = gobjSetting.UserTimeoutTime * 100000
                 mtmrUserTimeout.Enabled = True
             End If
             ' gbUseZILFirstPallet is refreshed from the saved setting so the rest of the client
