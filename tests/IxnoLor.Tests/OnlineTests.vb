@@ -48,6 +48,27 @@ Public Class OnlineTests
         End Using
     End Sub
 
+    ' A device that first worked disconnected keeps only the server's databases once online.
+    <Fact>
+    Public Sub OnlineDatabaseListReplacesTheLocalOne()
+        TestSetup.NewDevice("", True)
+        Using objDialogs As New cDialogs()
+            objDialogs.OnForm(Of LocateWebService)(Sub(frm) TestSetup.Control(Of Button)(frm, "cmdCancel").PerformClick())
+            TestSetup.StartProgram()
+        End Using
+        Assert.Equal(1, TestSetup.CountRows("tblKiwiDatabase WHERE fldCode = 'Batch'"))
+        TestSetup.CloseAllForms()
+        Dim objSettings As New cSettings(RadSqlHelper.GetPermanentMemoryPath())
+        objSettings.WebserviceUrl = mobjServer.Url
+        objSettings.SaveSettings(RadSqlHelper.GetPermanentMemoryPath())
+
+        Dim frmLogon As Logon = TestSetup.StartProgram()
+
+        Assert.Equal(2, TestSetup.Control(Of ListBox)(frmLogon, "lstConnections").Items.Count)
+        Assert.Equal(0, TestSetup.CountRows("tblKiwiDatabase WHERE fldCode = 'Batch'"))
+        Assert.Equal(2, TestSetup.CountRows("tblKiwiDatabase WHERE fldCode IN ('KIWI1', 'KIWI2')"))
+    End Sub
+
     ' Two users with different rights on the two databases (KIWI1 is client Melnotia, KIWI2
     ' Garnevik); neither the site change nor the new locations are taken.
     <Theory>
