@@ -581,8 +581,8 @@ Partial Public Class GarnevikBinReceipts
         Dim szMonth As String
         Dim szYear As String
         Try
-            ' Only the first space-separated token, the date, is kept. A two-digit year gets "20"
-            ' prepended: "05/03/24 ..." becomes "05/03/2024".
+            ' The date is the first space-separated token; the time after it is kept. A two-digit
+            ' year gets "20" prepended: "05/03/24 2:05 p.m." becomes "05/03/2024 2:05 PM".
             sdate = Split(szDate)
             stime = Split(sdate(0), "/")
             szDay = stime(0)
@@ -591,7 +591,7 @@ Partial Public Class GarnevikBinReceipts
             If szYear.Length = 2 Then
                 szYear = "20" & szYear
             End If
-            szDate = szDay & "/" & szMonth & "/" & szYear
+            szDate = szDay & "/" & szMonth & "/" & szYear & Mid(szDate, Len(sdate(0)) + 1)
             szDate = Replace(szDate, "a.m.", "AM")
             szDate = Replace(szDate, "p.m.", "PM")
             Return szDate
