@@ -835,8 +835,8 @@ Public Class BinTransfer
         End If
         Try
             ' All bins in the table belong to the one open docket, so the row count is the
-            ' docket's bin count.
-            szSql = "SELECT COUNT(fldBinTransferID) as fldCount FROM " & szTableName
+            ' docket's bin count. COUNT(*) serves both tables, whose keys are named differently.
+            szSql = "SELECT COUNT(*) as fldCount FROM " & szTableName
             cmdAddBins = gcnn.CreateCommand
             cmdAddBins.CommandText = szSql
             drAddBins = cmdAddBins.ExecuteReader

@@ -492,9 +492,10 @@ Partial Public Class GarnevikBinReceipts
     End Function
 
     ''' <summary>
-    ''' Each master row's "value" is split on " - " and only the part before it is compared. For
-    ''' example, a value of "123 - Name" matches a scanned "123". A missing table or dataset is
-    ''' caught and gives False, with the exception message.
+    ''' Column 1 of each master row (the service's "value", fldDescription when read back offline)
+    ''' is split on " - " and only the part before it is compared. For example, a value of
+    ''' "123 - Name" matches a scanned "123". A missing table or dataset is caught and gives False,
+    ''' with the exception message.
     ''' </summary>
     Private Function IsScannedTruckCoValid(ByRef szTruckCo As String, ByRef szErrorMessage As String) As Boolean
         Dim bIsScannedTruckCoValid As Boolean = False
@@ -503,7 +504,7 @@ Partial Public Class GarnevikBinReceipts
             Dim daTruckCoThing() As String
             'Check TruckCo against masterdata
             For Each datTruckCoRow As DataRow In mdstMasterdata.Tables("TruckCo").Rows
-                daTruckCoThing = Split(datTruckCoRow("value"), " - ")
+                daTruckCoThing = Split(datTruckCoRow(1), " - ")
                 If daTruckCoThing(0) = szTruckCo Then
                     bIsScannedTruckCoValid = True
                     mbValidScannedTruckCo = True
@@ -526,7 +527,7 @@ Partial Public Class GarnevikBinReceipts
             szErrorMessage = "The Pick Company you have scanned is not valid."
             'Check PickCo against masterdata
             For Each datPickCoRow As DataRow In mdstMasterdata.Tables("PickCo").Rows
-                daPickCoThing = Split(datPickCoRow("value"), " - ")
+                daPickCoThing = Split(datPickCoRow(1), " - ")
                 If daPickCoThing(0) = szPickCo Then
                     bIsScannedPickCoValid = True
                     Exit For
@@ -540,7 +541,7 @@ Partial Public Class GarnevikBinReceipts
     End Function
 
     ''' <summary>
-    ''' Unlike the company checks, the whole "value" must equal the scan. Nothing is split off.
+    ''' Unlike the company checks, the whole of column 1 must equal the scan. Nothing is split off.
     ''' </summary>
     Private Function IsScannedBinLocationValid(ByRef szBinLocation As String, ByRef szErrorMessage As String) As Boolean
         Try
@@ -548,7 +549,7 @@ Partial Public Class GarnevikBinReceipts
             szErrorMessage = "The Target Location you have scanned is not valid."
             'Check BinLocation against masterdata
             For Each datBinLocationRow As DataRow In mdstMasterdata.Tables("BinLocations").Rows
-                If datBinLocationRow("value") = szBinLocation Then
+                If datBinLocationRow(1) = szBinLocation Then
                     bIsScannedBinLocationValid = True
                     Exit For
                 End If

@@ -632,8 +632,9 @@ SetupScanning:
 
 #Region "Scan Processing"
   ''' <summary>
-  ''' A scan is valid when it equals the text before " - " in the "value" column of any row. For
-  ''' example, a row "AB12 - North" accepts "AB12", and a row without " - " must match in full. A
+  ''' A scan is valid when it equals the text before " - " in column 1 of any row (the service's
+  ''' "value", fldDescription when read back offline). For example, a row "AB12 - North" accepts
+  ''' "AB12", and a row without " - " must match in full. A
   ''' missing table makes the loop throw, so False comes back with the exception text instead of the
   ''' not-valid message.
   ''' </summary>
@@ -645,7 +646,7 @@ SetupScanning:
       szErrorMessage = "The " + szTablename + " you have scanned is not valid."
 
       For Each drRow In mdstMasterdata.Tables(szTablename).Rows
-        szValue = Split(CStr(drRow("value")), " - ")
+        szValue = Split(CStr(drRow(1)), " - ")
         If szValue(0) = szData Then
           blnIsScannedDataValid = True
           Exit For

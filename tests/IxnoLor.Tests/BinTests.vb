@@ -1,0 +1,165 @@
+Imports System.Windows.Forms
+Imports IxnoLor
+Imports Xunit
+
+''' <summary>
+''' The bin jobs: Yard Bin Receipts (GarnevikBinReceipts), NSS Bin Receipts, Yard and NSS Bin
+''' Transfer, Bin Receipt Settings and Recreate Table, against the stand-in server.
+''' </summary>
+Public Class BinTests
+    Implements IClassFixture(Of cServerFixture)
+
+    Private ReadOnly mobjServer As cServerFixture
+
+    Public Sub New(ByVal objServer As cServerFixture)
+        mobjServer = objServer
+    End Sub
+
+    ''' <summary>
+    ''' A new device online, logged on as manager on KIWI2; the logon's questions (site move,
+    ''' location download) are answered Yes and No, and their texts are dropped.
+    ''' </summary>
+    Private Function pvteLogOnManager(ByVal objDialogs As cDialogs) As MainMenu
+        TestSetup.NewDevice(mobjServer.Url, True)
+        Dim frmMenu As MainMenu = TestSetup.LogOn(TestSetup.StartProgram(), "manager", "kiwi123", 1)
+        objDialogs.Messages.Clear()
+        Return frmMenu
+    End Function
+
+    ''' <summary>
+    ''' Clicks a button of MainMenu's Transfers tab, as the user does after choosing the tab.
+    ''' </summary>
+    Private Shared Sub pvteTransfers(ByVal frmMenu As MainMenu, ByVal szButton As String)
+        TestSetup.Control(Of TabControl)(frmMenu, "tabRF").SelectedIndex = 3
+        Application.DoEvents()
+        TestSetup.Control(Of Button)(frmMenu, szButton).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' "name|content" of each file the server has received, from its working copy of the data.
+    ''' </summary>
+    Private Function pvteUploadedFiles() As String()
+        Dim dst As New System.Data.DataSet()
+        dst.ReadXml(System.IO.Path.Combine(mobjServer.WorkFolder, "KiwiPpcRfServerData.xml"), System.Data.XmlReadMode.ReadSchema)
+        Return dst.Tables("UploadedFiles").Rows.Cast(Of System.Data.DataRow)().Select(Function(r) CStr(r("Name")) & "|" & CStr(r("Content"))).ToArray()
+    End Function
+
+    Private Shared Sub pvteKey(ByVal frm As Form, ByVal szControl As String, ByVal szText As String)
+        TestSetup.Control(Of TextBox)(frm, szControl).Text = szText
+        TestSetup.Invoke(frm, szControl & "_KeyPress", TestSetup.Control(Of TextBox)(frm, szControl), New KeyPressEventArgs(ChrW(13)))
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub YardBinReceiptsTwoDocketsAreSentOneFileEachAndPurged()
+        Using objDialogs As New cDialogs("Yes", "No")
+            Dim frmMenu As MainMenu = pvteLogOnManager(objDialogs)
+            pvteTransfers(frmMenu, "btnBinReciepts")
+            Dim frm As GarnevikBinReceipts = TestSetup.OpenForm(Of GarnevikBinReceipts)()
+            Assert.True(frm IsNot Nothing, objDialogs.Text & " forms: " & String.Join(",", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & ":" & f.Visible.ToString())) & " en=" & TestSetup.Control(Of Button)(frmMenu, "btnBinReciepts").Enabled.ToString())
+            Assert.Equal("TC01", TestSetup.Control(Of TextBox)(frm, "txtTruckCo").Text)
+            Assert.Equal(2, TestSetup.CountRows("tblPickCo"))
+
+            pvteKey(frm, "txtDocketNumber", "1234")
+            TestSetup.Control(Of TextBox)(frm, "txtExpectedQuantity").Text = "2"
+            pvteKey(frm, "txtScanBin", "0042000001")
+            pvteKey(frm, "txtScanBin", "0042000002")
+            ' A bin of another yard asks for a second docket on the next tab, then is scanned again.
+            pvteKey(frm, "txtScanBin", "0077000003")
+            TestSetup.Control(Of TextBox)(frm, "txtTab2DocketNumber").Text = "00005678"
+            TestSetup.Control(Of TextBox)(frm, "txtTab2ExpectedQuantity").Text = "1"
+            pvteKey(frm, "txtScanBin", "0077000003")
+            Assert.Equal("Please enter new Docket information and Re-Scan the Bin", objDialogs.Text)
+            Assert.Equal(3, TestSetup.CountRows("tblGarnevikBinReceiptsBin"))
+            Assert.Equal(1, TestSetup.CountRows("tblGarnevikBinReceiptsBin b JOIN tblGarnevikBinReceipts d ON d.fldGarnevikBinReceiptsID = b.fldDocketID WHERE d.fldDocketNumber = '00005678' AND d.fldYard = '0077'"))
+
+            ' View, then Process: one file per docket, then the local dockets are gone.
+            TestSetup.Control(Of Button)(frm, "btnBinList").PerformClick()
+            Application.DoEvents()
+            Assert.Equal(2, TestSetup.Control(Of ComboBox)(frm, "cmbBinListDockets").Items.Count)
+            TestSetup.Control(Of Button)(frm, "btnBinListProcessDockets").PerformClick()
+            Application.DoEvents()
+            TestSetup.Control(Of Button)(frm, "btnConvertToFile").PerformClick()
+            Application.DoEvents()
+            Assert.Equal("2 Dockets successfully processed.", TestSetup.Control(Of Label)(frm, "lblProcessDockets").Text)
+            Assert.Equal(0, TestSetup.CountRows("tblGarnevikBinReceipts"))
+            Assert.Equal("KIWI2", BeginEnd.gszDatabaseConnection)
+            Dim szFiles() As String = pvteUploadedFiles()
+            Assert.Equal(2, szFiles.Length)
+            Assert.Equal(1, objDialogs.Messages.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NssBinReceiptsTwoDocketsAreSentOneFileEachAndPurged()
+        Using objDialogs As New cDialogs()
+            Dim frmMenu As MainMenu = pvteLogOnManager(objDialogs)
+            Dim nFiles As Integer = pvteUploadedFiles().Length
+            pvteTransfers(frmMenu, "btnNssBinReceipts")
+            Dim frm As NSSBinReciept = TestSetup.OpenForm(Of NSSBinReciept)()
+            Assert.True(frm IsNot Nothing AndAlso frm.Visible, objDialogs.Text)
+            Assert.Equal("REJ", TestSetup.Control(Of TextBox)(frm, "txtNSSType").Text)
+            Assert.Equal(2, TestSetup.CountRows("tblNSSType"))
+
+            For Each szDocket As String In {"4521", "4522"}
+                TestSetup.Control(Of TextBox)(frm, "txtDocketNumber").Text = szDocket
+                TestSetup.Control(Of TextBox)(frm, "txtExpectedQuantity").Text = "1"
+                TestSetup.Invoke(frm, "pvteProcessScan", "00421" & szDocket & "0")
+                Application.DoEvents()
+                TestSetup.Control(Of Button)(frm, "btnNewTruck").PerformClick()
+            Next
+            Assert.Equal("", objDialogs.Text)
+            Assert.Equal(2, TestSetup.CountRows("tblNSSBin"))
+
+            TestSetup.Control(Of TabControl)(frm, "TabControl1").SelectedIndex = 1
+            Application.DoEvents()
+            Assert.Equal(2, TestSetup.Control(Of ComboBox)(frm, "cmbBinListDockets").Items.Count)
+            TestSetup.Control(Of Button)(frm, "btnBinListProcessDockets").PerformClick()
+            Application.DoEvents()
+            TestSetup.Control(Of Button)(frm, "btnConvertToFile").PerformClick()
+            Application.DoEvents()
+            Assert.Equal("2 Dockets successfully processed.", TestSetup.Control(Of Label)(frm, "lblProcessDockets").Text)
+            Assert.Equal(0, TestSetup.CountRows("tblNSSDocket") + TestSetup.CountRows("tblNSSBin"))
+            Assert.Equal(nFiles + 2, pvteUploadedFiles().Length)
+            Assert.Equal("KIWI2", BeginEnd.gszDatabaseConnection)
+            Assert.Equal("", objDialogs.Text)
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("cmdBinTransfer", "FLD", "0042100001", "0042200002")>
+    <InlineData("cmdNssBinTransfer", "NSS", "0042600001", "0042700002")>
+    Public Sub BinTransferSendsOneFileAndNewClearsTheDocket(ByVal szButton As String, ByVal szType As String, ByVal szBin1 As String, ByVal szBin2 As String)
+        Using objDialogs As New cDialogs("Yes", "Yes")
+            Dim frmMenu As MainMenu = pvteLogOnManager(objDialogs)
+            pvteTransfers(frmMenu, szButton)
+            Dim frm As BinTransfer = TestSetup.OpenForm(Of BinTransfer)()
+            Assert.True(frm IsNot Nothing AndAlso frm.Visible, objDialogs.Text)
+            Dim szTable As String = If(szType = "FLD", "tblBinTransfer", "tblNssBinTransfer")
+
+            ' New on a docket with bins asks, then deletes them.
+            TestSetup.Control(Of TextBox)(frm, "txtDocketNumber").Text = "777"
+            pvteKey(frm, "txtBinNumber", szBin1)
+            Assert.Equal(1, TestSetup.CountRows(szTable))
+            TestSetup.Control(Of Button)(frm, "btnNew").PerformClick()
+            Application.DoEvents()
+            Assert.Equal(0, TestSetup.CountRows(szTable))
+
+            TestSetup.Control(Of TextBox)(frm, "txtDocketNumber").Text = "778"
+            pvteKey(frm, "txtBinNumber", szBin1)
+            pvteKey(frm, "txtBinNumber", szBin2)
+            TestSetup.Control(Of Button)(frm, "btnSend").PerformClick()
+            Application.DoEvents()
+            Assert.Equal(0, TestSetup.CountRows(szTable))
+            Dim szFile As String = pvteUploadedFiles().Last()
+            Dim szFrom As String = If(szType = "FLD", "SIT1", "PHA1")
+            Dim szTo As String = If(szType = "FLD", "SIT2", "PHB2")
+            Assert.EndsWith(String.Join(ChrW(166), "HDR", "00000778", Now.ToString("yyyyMMdd"), szFrom, szTo, szType) & vbLf &
+                "ITM" & ChrW(166) & szBin1 & vbLf & "ITM" & ChrW(166) & szBin2 & vbLf, szFile)
+            Assert.Equal("KIWI2", BeginEnd.gszDatabaseConnection)
+            Assert.Equal(2, objDialogs.Messages.Count)
+        End Using
+    End Sub
+
+End Class
