@@ -45,8 +45,6 @@ Partial Class BinReceiptSettings
     Friend WithEvents txtNSSTruckCoPrefix As System.Windows.Forms.TextBox
     Friend WithEvents lblNSSNSSTypePrefix As System.Windows.Forms.Label
     Friend WithEvents txtNSSNSSTypePrefix As System.Windows.Forms.TextBox
-    Friend WithEvents lblNSSBinTypePrefix As System.Windows.Forms.Label
-    Friend WithEvents txtNSSBinTypePrefix As System.Windows.Forms.TextBox
     Friend WithEvents lblNSSBinLocationPrefix As System.Windows.Forms.Label
     Friend WithEvents txtNSSBinLocationPrefix As System.Windows.Forms.TextBox
     Friend WithEvents chkNSSUseInBatchMode As System.Windows.Forms.CheckBox
@@ -97,8 +95,6 @@ Partial Class BinReceiptSettings
         Me.txtNSSTruckCoPrefix = New System.Windows.Forms.TextBox
         Me.lblNSSNSSTypePrefix = New System.Windows.Forms.Label
         Me.txtNSSNSSTypePrefix = New System.Windows.Forms.TextBox
-        Me.lblNSSBinTypePrefix = New System.Windows.Forms.Label
-        Me.txtNSSBinTypePrefix = New System.Windows.Forms.TextBox
         Me.lblNSSBinLocationPrefix = New System.Windows.Forms.Label
         Me.txtNSSBinLocationPrefix = New System.Windows.Forms.TextBox
         Me.chkNSSUseInBatchMode = New System.Windows.Forms.CheckBox
@@ -319,31 +315,20 @@ Partial Class BinReceiptSettings
         Me.txtNSSNSSTypePrefix.Location = New System.Drawing.Point(108, 124)
         Me.txtNSSNSSTypePrefix.Size = New System.Drawing.Size(108, 21)
         '
-        'lblNSSBinTypePrefix
-        '
-        Me.lblNSSBinTypePrefix.Location = New System.Drawing.Point(4, 150)
-        Me.lblNSSBinTypePrefix.Size = New System.Drawing.Size(100, 16)
-        Me.lblNSSBinTypePrefix.Text = "BinTypePrefix"
-        '
-        'txtNSSBinTypePrefix
-        '
-        Me.txtNSSBinTypePrefix.Location = New System.Drawing.Point(108, 148)
-        Me.txtNSSBinTypePrefix.Size = New System.Drawing.Size(108, 21)
-        '
         'lblNSSBinLocationPrefix
         '
-        Me.lblNSSBinLocationPrefix.Location = New System.Drawing.Point(4, 174)
+        Me.lblNSSBinLocationPrefix.Location = New System.Drawing.Point(4, 150)
         Me.lblNSSBinLocationPrefix.Size = New System.Drawing.Size(100, 16)
         Me.lblNSSBinLocationPrefix.Text = "BinLocationPrefix"
         '
         'txtNSSBinLocationPrefix
         '
-        Me.txtNSSBinLocationPrefix.Location = New System.Drawing.Point(108, 172)
+        Me.txtNSSBinLocationPrefix.Location = New System.Drawing.Point(108, 148)
         Me.txtNSSBinLocationPrefix.Size = New System.Drawing.Size(108, 21)
         '
         'chkNSSUseInBatchMode
         '
-        Me.chkNSSUseInBatchMode.Location = New System.Drawing.Point(4, 196)
+        Me.chkNSSUseInBatchMode.Location = New System.Drawing.Point(4, 172)
         Me.chkNSSUseInBatchMode.Size = New System.Drawing.Size(200, 20)
         Me.chkNSSUseInBatchMode.Text = "UseInBatchMode"
         '
@@ -396,8 +381,6 @@ Partial Class BinReceiptSettings
         Me.pnlNSS.Controls.Add(Me.txtNSSTruckCoPrefix)
         Me.pnlNSS.Controls.Add(Me.lblNSSNSSTypePrefix)
         Me.pnlNSS.Controls.Add(Me.txtNSSNSSTypePrefix)
-        Me.pnlNSS.Controls.Add(Me.lblNSSBinTypePrefix)
-        Me.pnlNSS.Controls.Add(Me.txtNSSBinTypePrefix)
         Me.pnlNSS.Controls.Add(Me.lblNSSBinLocationPrefix)
         Me.pnlNSS.Controls.Add(Me.txtNSSBinLocationPrefix)
         Me.pnlNSS.Controls.Add(Me.chkNSSUseInBatchMode)

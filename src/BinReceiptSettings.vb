@@ -61,7 +61,6 @@ Partial Public Class BinReceiptSettings
                 txtNSSNSSType.Text = mobjNSSSettings.NSSType
                 txtNSSTruckCoPrefix.Text = mobjNSSSettings.TruckCoPrefix
                 txtNSSNSSTypePrefix.Text = mobjNSSSettings.NSSTypePrefix
-                txtNSSBinTypePrefix.Text = mobjNSSSettings.BinTypePrefix
                 txtNSSBinLocationPrefix.Text = mobjNSSSettings.BinLocationPrefix
                 chkNSSUseInBatchMode.Checked = mobjNSSSettings.UseInBatchMode
             End If
@@ -104,7 +103,6 @@ Partial Public Class BinReceiptSettings
                 mobjNSSSettings.NSSType = txtNSSNSSType.Text
                 mobjNSSSettings.TruckCoPrefix = txtNSSTruckCoPrefix.Text
                 mobjNSSSettings.NSSTypePrefix = txtNSSNSSTypePrefix.Text
-                mobjNSSSettings.BinTypePrefix = txtNSSBinTypePrefix.Text
                 mobjNSSSettings.BinLocationPrefix = txtNSSBinLocationPrefix.Text
                 mobjNSSSettings.UseInBatchMode = chkNSSUseInBatchMode.Checked
                 bSaved = mobjNSSSettings.SaveRecord(GetPermanentMemoryPath(), szErrorMessage)

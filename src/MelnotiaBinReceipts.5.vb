@@ -43,7 +43,10 @@ Partial Public Class MelnotiaBinReceipts
                 End If
             Else
                 MsgBox("Please go back into RF range and get Masterdata.", MsgBoxStyle.Exclamation, "No Masterdata")
-                Call CloseForm()
+                ' Closed once Load has finished: a form closed inside its Load is disposed before
+                ' Show is done with it (Mono then fails in Show).
+                BeginInvoke(New MethodInvoker(AddressOf CloseForm))
+                Exit Sub
             End If
 
             ' The loaders run only when the service returned tables. mbMissingMasterData is

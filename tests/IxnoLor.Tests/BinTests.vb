@@ -56,7 +56,7 @@ Public Class BinTests
         Using objDialogs As New cDialogs("Yes", "No")
             Dim frmMenu As MainMenu = pvteLogOnManager(objDialogs)
             pvteTransfers(frmMenu, "btnBinReciepts")
-            Dim frm As GarnevikBinReceipts = TestSetup.OpenForm(Of GarnevikBinReceipts)()
+            Dim frm As GarnevikBinReceipts = CType(TestSetup.Control(Of Form)(frmMenu, "mfrmBinReciepts"), GarnevikBinReceipts)
             Assert.True(frm IsNot Nothing, objDialogs.Text & " forms: " & String.Join(",", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & ":" & f.Visible.ToString())) & " en=" & TestSetup.Control(Of Button)(frmMenu, "btnBinReciepts").Enabled.ToString())
             Assert.Equal("TC01", TestSetup.Control(Of TextBox)(frm, "txtTruckCo").Text)
             Assert.Equal(2, TestSetup.CountRows("tblPickCo"))
@@ -87,6 +87,10 @@ Public Class BinTests
             Assert.Equal("KIWI2", BeginEnd.gszDatabaseConnection)
             Dim szFiles() As String = pvteUploadedFiles()
             Assert.Equal(2, szFiles.Length)
+            ' The name and the HDR carry the docket's received date and time.
+            Dim datReceived As Date = Date.ParseExact(szFiles(0).Substring(15, 14), "yyyyMMddHHmmss", Nothing)
+            Assert.InRange(datReceived, Now.AddMinutes(-5), Now)
+            Assert.Contains(ChrW(166) & datReceived.ToString("HHmmss") & ChrW(166) & "PAD1", szFiles(0))
             Assert.Equal(1, objDialogs.Messages.Count)
         End Using
     End Sub
@@ -97,7 +101,7 @@ Public Class BinTests
             Dim frmMenu As MainMenu = pvteLogOnManager(objDialogs)
             Dim nFiles As Integer = pvteUploadedFiles().Length
             pvteTransfers(frmMenu, "btnNssBinReceipts")
-            Dim frm As NSSBinReciept = TestSetup.OpenForm(Of NSSBinReciept)()
+            Dim frm As NSSBinReciept = TestSetup.Control(Of NSSBinReciept)(frmMenu, "mfrmNSSBinReciept")
             Assert.True(frm IsNot Nothing AndAlso frm.Visible, objDialogs.Text)
             Assert.Equal("REJ", TestSetup.Control(Of TextBox)(frm, "txtNSSType").Text)
             Assert.Equal(2, TestSetup.CountRows("tblNSSType"))
@@ -134,7 +138,7 @@ Public Class BinTests
         Using objDialogs As New cDialogs("Yes", "Yes")
             Dim frmMenu As MainMenu = pvteLogOnManager(objDialogs)
             pvteTransfers(frmMenu, szButton)
-            Dim frm As BinTransfer = TestSetup.OpenForm(Of BinTransfer)()
+            Dim frm As BinTransfer = TestSetup.Control(Of BinTransfer)(frmMenu, "mfrmBinTransfers")
             Assert.True(frm IsNot Nothing AndAlso frm.Visible, objDialogs.Text)
             Dim szTable As String = If(szType = "FLD", "tblBinTransfer", "tblNssBinTransfer")
 
@@ -146,19 +150,183 @@ Public Class BinTests
             Application.DoEvents()
             Assert.Equal(0, TestSetup.CountRows(szTable))
 
-            TestSetup.Control(Of TextBox)(frm, "txtDocketNumber").Text = "778"
+            Dim szDocket As String = If(szType = "FLD", "778", "779")
+            TestSetup.Control(Of TextBox)(frm, "txtDocketNumber").Text = szDocket
             pvteKey(frm, "txtBinNumber", szBin1)
             pvteKey(frm, "txtBinNumber", szBin2)
             TestSetup.Control(Of Button)(frm, "btnSend").PerformClick()
             Application.DoEvents()
-            Assert.Equal(0, TestSetup.CountRows(szTable))
+            Assert.True(TestSetup.CountRows(szTable) = 0, objDialogs.Text)
             Dim szFile As String = pvteUploadedFiles().Last()
             Dim szFrom As String = If(szType = "FLD", "SIT1", "PHA1")
             Dim szTo As String = If(szType = "FLD", "SIT2", "PHB2")
-            Assert.EndsWith(String.Join(ChrW(166), "HDR", "00000778", Now.ToString("yyyyMMdd"), szFrom, szTo, szType) & vbLf &
+            Assert.EndsWith(String.Join(ChrW(166), "HDR", "00000" & szDocket, Now.ToString("yyyyMMdd"), szFrom, szTo, szType) & vbLf &
                 "ITM" & ChrW(166) & szBin1 & vbLf & "ITM" & ChrW(166) & szBin2 & vbLf, szFile)
             Assert.Equal("KIWI2", BeginEnd.gszDatabaseConnection)
             Assert.Equal(2, objDialogs.Messages.Count)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Settings > Bin Receipt Settings > Yard: types the fields and saves.
+    ''' </summary>
+    Private Shared Function pvteSaveYardSettings(ByVal frmMenu As MainMenu, ByVal szAimTime As String) As BinReceiptSettings
+        TestSetup.Control(Of MenuItem)(frmMenu, "MenuItem20").PerformClick()
+        Application.DoEvents()
+        Dim frm As BinReceiptSettings = TestSetup.OpenForm(Of BinReceiptSettings)()
+        TestSetup.Control(Of TextBox)(frm, "txtYardTruckCo").Text = "TC02"
+        TestSetup.Control(Of TextBox)(frm, "txtYardPickCo").Text = "PG02"
+        TestSetup.Control(Of TextBox)(frm, "txtYardBinType").Text = "HLF"
+        TestSetup.Control(Of TextBox)(frm, "txtYardTargetLocation").Text = "PAD2"
+        TestSetup.Control(Of TextBox)(frm, "txtYardAimTime").Text = szAimTime
+        TestSetup.Control(Of TextBox)(frm, "txtYardDocketNoPrefix").Text = "D"
+        TestSetup.Control(Of TextBox)(frm, "txtYardTruckCoPrefix").Text = "T"
+        TestSetup.Control(Of TextBox)(frm, "txtYardPickGangPrefix").Text = "G"
+        TestSetup.Control(Of TextBox)(frm, "txtYardBinLocationPrefix").Text = "L"
+        TestSetup.Control(Of CheckBox)(frm, "chkYardUseInBatchMode").Checked = True
+        TestSetup.Control(Of Button)(frm, "btnSave").PerformClick()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    Private Shared Sub pvteScan(ByVal frm As GarnevikBinReceipts, ByVal szScan As String)
+        GetType(GarnevikBinReceipts).GetField("mszScan", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(frm, szScan)
+        TestSetup.Invoke(frm, "pvteUpdateUi", frm, EventArgs.Empty)
+        Application.DoEvents()
+    End Sub
+
+    <Theory>
+    <InlineData("Yard")>
+    <InlineData("NSS")>
+    Public Sub BinReceiptSettingsAreSavedAndReloaded(ByVal szMode As String)
+        Using objDialogs As New cDialogs()
+            Dim frmMenu As MainMenu = pvteLogOnManager(objDialogs)
+            Dim frm As BinReceiptSettings
+            If szMode = "Yard" Then
+                frm = pvteSaveYardSettings(frmMenu, "5")
+            Else
+                TestSetup.Control(Of MenuItem)(frmMenu, "MenuItem21").PerformClick()
+                Application.DoEvents()
+                frm = TestSetup.OpenForm(Of BinReceiptSettings)()
+                TestSetup.Control(Of TextBox)(frm, "txtNSSTruckCo").Text = "TC02"
+                TestSetup.Control(Of TextBox)(frm, "txtNSSTruckCoPrefix").Text = "T"
+                TestSetup.Control(Of Button)(frm, "btnSave").PerformClick()
+                Application.DoEvents()
+            End If
+            Assert.False(frm.Visible)
+            TestSetup.Control(Of MenuItem)(frmMenu, If(szMode = "Yard", "MenuItem20", "MenuItem21")).PerformClick()
+            Application.DoEvents()
+            Assert.True(frm.Visible)
+            Assert.Equal("TC02", TestSetup.Control(Of TextBox)(frm, "txt" & szMode & "TruckCo").Text)
+            Assert.Equal("T", TestSetup.Control(Of TextBox)(frm, "txt" & szMode & "TruckCoPrefix").Text)
+            Assert.True(System.IO.File.Exists("/Application/KiwiRf/" & If(szMode = "Yard", "", "NSS") & "BinReceiptSettings.config"))
+            Assert.Equal("", objDialogs.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BinReceiptSettingsWithAnAimTimeThatIsNoNumberAreNotSaved()
+        Using objDialogs As New cDialogs()
+            Dim frm As BinReceiptSettings = pvteSaveYardSettings(pvteLogOnManager(objDialogs), "five")
+            Assert.True(frm.Visible)
+            Assert.False(System.IO.File.Exists("/Application/KiwiRf/BinReceiptSettings.config"))
+            Assert.Contains("five", objDialogs.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The saved Yard settings give the receipts screen its defaults and prefixes; prefixed scans
+    ''' are checked against the masterdata, online from the service and offline (batch mode) from
+    ''' the local tables that the online open kept.
+    ''' </summary>
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub YardReceiptsTakeTheSettingsAndCheckPrefixedScans(ByVal bOnline As Boolean)
+        Using objDialogs As New cDialogs("Yes", "No")
+            Dim frmMenu As MainMenu = pvteLogOnManager(objDialogs)
+            pvteSaveYardSettings(frmMenu, "0")
+            pvteTransfers(frmMenu, "btnBinReciepts")
+            Dim frm As GarnevikBinReceipts = CType(TestSetup.Control(Of Form)(frmMenu, "mfrmBinReciepts"), GarnevikBinReceipts)
+            If Not bOnline Then
+                frm.Close()
+                TestSetup.Control(Of MenuItem)(frmMenu, "MenuItem10").PerformClick()
+                Application.DoEvents()
+                Environment.SetEnvironmentVariable("IXNOLOR_RF_ADAPTER", "none")
+                frmMenu = TestSetup.LogOn(TestSetup.OpenForm(Of Logon)(), "manager", "", 0)
+                objDialogs.Messages.Clear()
+                pvteTransfers(frmMenu, "btnBinReciepts")
+                frm = CType(TestSetup.Control(Of Form)(frmMenu, "mfrmBinReciepts"), GarnevikBinReceipts)
+            End If
+            Assert.True(frm IsNot Nothing AndAlso frm.Visible, objDialogs.Text)
+            Assert.Equal("TC02", TestSetup.Control(Of TextBox)(frm, "txtTruckCo").Text)
+            Assert.Equal("PAD2", TestSetup.Control(Of TextBox)(frm, "txtBinLocation").Text)
+
+            pvteScan(frm, "TTC01")
+            pvteScan(frm, "GPG01")
+            pvteScan(frm, "LPAD1")
+            pvteScan(frm, "D1234567")
+            Assert.Equal("TC01", TestSetup.Control(Of TextBox)(frm, "txtTruckCo").Text)
+            Assert.Equal("PG01", TestSetup.Control(Of TextBox)(frm, "txtPickCo").Text)
+            Assert.Equal("PAD1", TestSetup.Control(Of TextBox)(frm, "txtBinLocation").Text)
+            Assert.Equal("01234567", TestSetup.Control(Of TextBox)(frm, "txtDocketNumber").Text)
+            Assert.Equal("", objDialogs.Text)
+
+            pvteScan(frm, "TTC09")
+            pvteScan(frm, "GPG09")
+            pvteScan(frm, "LPAD")
+            Assert.Equal("The Truck Company you have scanned is not valid. | The Pick Company you have scanned is not valid. | The Target Location you have scanned is not valid.", objDialogs.Text)
+            Assert.Equal("TC01", TestSetup.Control(Of TextBox)(frm, "txtTruckCo").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MelnotiaReceiptsOfflineRefuseWithTheirOwnMessage()
+        TestSetup.NewDevice("", False)
+        Using objDialogs As New cDialogs()
+            objDialogs.OnForm(Of LocateWebService)(Sub(frmLocate) TestSetup.Control(Of Button)(frmLocate, "cmdCancel").PerformClick())
+            Dim frmMenu As MainMenu = TestSetup.LogOn(TestSetup.StartProgram(), "batch", "", 0)
+            pvteTransfers(frmMenu, "btnBinReciepts")
+            Assert.Equal("Please go back into RF range and get Masterdata.", objDialogs.Text)
+            Dim frm As MelnotiaBinReceipts = CType(TestSetup.Control(Of Form)(frmMenu, "mfrmBinReciepts"), MelnotiaBinReceipts)
+            Assert.True(frm Is Nothing OrElse frm.IsDisposed)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecreateGarnevikBinReceiptBinsEmptiesTheTable()
+        Using objDialogs As New cDialogs()
+            Dim frmMenu As MainMenu = pvteLogOnManager(objDialogs)
+            Dim cmd As System.Data.SqlServerCe.SqlCeCommand = BeginEnd.gcnn.CreateCommand()
+            cmd.CommandText = "INSERT INTO tblGarnevikBinReceiptsBin (fldDocketID, fldBinNumber) VALUES (1, '0042000001')"
+            cmd.ExecuteNonQuery()
+            TestSetup.Control(Of MenuItem)(frmMenu, "MenuItem14").PerformClick()
+            Application.DoEvents()
+            Assert.Equal(0, TestSetup.CountRows("tblGarnevikBinReceiptsBin"))
+            cmd = BeginEnd.gcnn.CreateCommand()
+            cmd.CommandText = "INSERT INTO tblGarnevikBinReceiptsBin (fldDocketID, fldBinNumber, fldBinType, fldBinPickDate) VALUES (1, '0042000001', 'STD', '')"
+            cmd.ExecuteNonQuery()
+            Assert.Equal(1, TestSetup.CountRows("tblGarnevikBinReceiptsBin"))
+            Assert.Equal("", objDialogs.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub YardReceiptsInBatchModeWithoutMasterdataRefuseAndClose()
+        TestSetup.NewDevice("", False)
+        Using objDialogs As New cDialogs()
+            objDialogs.OnForm(Of LocateWebService)(Sub(frmLocate) TestSetup.Control(Of Button)(frmLocate, "cmdCancel").PerformClick())
+            Dim frmMenu As MainMenu = TestSetup.LogOn(TestSetup.StartProgram(), "batch", "", 0)
+            pvteSaveYardSettings(frmMenu, "0")
+            TestSetup.Control(Of MenuItem)(frmMenu, "MenuItem10").PerformClick()
+            Application.DoEvents()
+            frmMenu = TestSetup.LogOn(TestSetup.OpenForm(Of Logon)(), "batch", "", 0)
+            objDialogs.Messages.Clear()
+            pvteTransfers(frmMenu, "btnBinReciepts")
+            Dim frm As GarnevikBinReceipts = CType(TestSetup.Control(Of Form)(frmMenu, "mfrmBinReciepts"), GarnevikBinReceipts)
+            Assert.True(frm Is Nothing OrElse frm.IsDisposed)
+            Assert.Equal("You do not have all required Masterdata. Missing :" & vbNewLine & "BinLocations" & vbNewLine &
+                "PickCo" & vbNewLine & "TruckCo" & vbNewLine & "BinTypes" & vbNewLine, objDialogs.Text)
         End Using
     End Sub
 
