@@ -123,9 +123,11 @@ Partial Public Class BinReceiptSettings
     End Sub
 
     ''' <summary>
-    ''' MainMenu keeps this form for the next open, so it is hidden, not closed.
+    ''' MainMenu keeps this form for the next open, so it is hidden, not closed. MainMenu stopped
+    ''' the automatic send before opening it; it starts again here, as after Location Settings.
     ''' </summary>
     Private Sub pvteCloseForm()
+        If gobjSetting.AutoExportLocations Then SetupAutoRf()
         If gobjSetting.UserTimeout Then
             mtmrUserTimeout.Enabled = True
         End If

@@ -36,20 +36,28 @@ Partial Public Class KiwiPpcRfServer
         szErrorMessage = ""
 
         SyncLock cServerData.SyncRoot
-            If pvteFindDatabase(szDatabase) Is Nothing Then
+            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
+            If odtrDatabase Is Nothing Then
                 szErrorMessage = pvteUnknownDatabase(szDatabase)
                 Return False
             End If
 
             For Each odtr As DataRow In cServerData.Data.Tables("Masterdata").Rows
-                If CStr(odtr("Site")) = nSite.ToString() Then
+                ' A row that names a database belongs to that database only.
+                If CStr(odtr("Site")) = nSite.ToString() AndAlso _
+                   (Not odtr.Table.Columns.Contains("Database") OrElse IsDBNull(odtr("Database")) OrElse CStr(odtr("Database")) = CStr(odtrDatabase("Code"))) Then
                     Dim szTable As String = CStr(odtr("TableName"))
                     If Not dst.Tables.Contains(szTable) Then
                         Dim tbl As DataTable = dst.Tables.Add(szTable)
                         tbl.Columns.Add("code", GetType(String))
                         tbl.Columns.Add("value", GetType(String))
                     End If
-                    dst.Tables(szTable).Rows.Add(CStr(odtr("Code")), CStr(odtr("Value")))
+                    Dim odtrNew As DataRow = dst.Tables(szTable).Rows.Add(CStr(odtr("Code")), CStr(odtr("Value")))
+                    ' A third column where the list has one (the container trucks' company number).
+                    If odtr.Table.Columns.Contains("Number") AndAlso Not IsDBNull(odtr("Number")) Then
+                        If Not dst.Tables(szTable).Columns.Contains("Number") Then dst.Tables(szTable).Columns.Add("Number", GetType(String))
+                        odtrNew("Number") = CStr(odtr("Number"))
+                    End If
                 End If
             Next
         End SyncLock

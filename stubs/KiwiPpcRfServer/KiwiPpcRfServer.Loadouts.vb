@@ -1,31 +1,18 @@
 ' Stands in for the real KiwiPpcRf server: the methods of the Loadouts jobs (MelnoTiaLoadouts.vb,
 ' LoadoutValidation.vb, OrderValidation.vb, Container.vb): despatch envelopes and the pallets
 ' loaded onto them, the orders (delivery requests) they load against, the order summary, the
-' container loadout note, and the masterdata lists (GetMasterdata; the Loadout Note asks for
-' eContainer, the truck companies).
+' container loadout note. The truck companies of the Loadout Note come from GetMasterdata
+' (KiwiPpcRfServer.Bins.vb) for eContainer.
 ' Data (KiwiPpcRfServerData.Loadouts.xml): Envelopes, EnvelopePallets (the pallets on each
 ' envelope; Validated = checked by Envelope validation), OrderLines (pack, size, class, brand and
 ' the pallets required), OrderPallets (the pallets allocated to each order), Masterdata (one row
-' per list item: Site = the eSite name, TableName, Code, Description, Number), ContainerLoadouts
+' per list item: Database, Site = the eSite name, TableName, Code, Value, Number), ContainerLoadouts
 ' (the notes received). Pallet numbers are kept as 8 digits; the pallets are those of Pallets.
 Imports System.Collections.Generic
 Imports System.Data
 Imports System.Globalization
 Imports System.Web.Services
 Imports System.Web.Services.Protocols
-
-' The proxy's enum (Reference.vb), sent by member name.
-<System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://tempuri.org/KiwiPpcRfServer1/KiwiPcRf")> _
-Public Enum eSite
-    eMelnotia
-    eGarnevik
-    eGalratro
-    eBinSites
-    eItaly
-    eBinPackhouses
-    ePelraLin
-    eContainer
-End Enum
 
 Partial Public Class KiwiPpcRfServer
 
@@ -286,48 +273,7 @@ Partial Public Class KiwiPpcRfServer
         Return True
     End Function
 
-    ' Masterdata of a site: one table per TableName of the site's Masterdata rows of the database
-    ' (in the order of the data), columns Code, Description and, when any row has one, Number.
-    ' eContainer: table "ContainerTrucks" (truck company code, description, company number).
-    <WebMethod(), System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/KiwiPpcRfServer1/KiwiPcRf/GetMasterdata", RequestNamespace:="http://tempuri.org/KiwiPpcRfServer1/KiwiPcRf", ResponseNamespace:="http://tempuri.org/KiwiPpcRfServer1/KiwiPcRf", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)> _
-    Public Function GetMasterdata(ByVal szUser As String, ByVal szDatabase As String, ByRef dstDataset As System.Data.DataSet, ByVal nSite As eSite, ByRef szErrorMessage As String) As Boolean
-        dstDataset = pvteEmptyDataSet()
-        szErrorMessage = ""
-
-        SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
-
-            Dim dst As New DataSet()
-            For Each odtr As DataRow In cServerData.Data.Tables("Masterdata").Rows
-                If Not (pvteSame(odtr("Database"), odtrDatabase("Code")) AndAlso pvteSame(odtr("Site"), nSite.ToString())) Then Continue For
-                Dim szTable As String = CStr(odtr("TableName"))
-                If Not dst.Tables.Contains(szTable) Then
-                    Dim tblNew As DataTable = dst.Tables.Add(szTable)
-                    tblNew.Columns.Add("Code", GetType(String))
-                    tblNew.Columns.Add("Description", GetType(String))
-                End If
-                Dim tbl As DataTable = dst.Tables(szTable)
-                If pvteColumn(odtr, "Number").Length > 0 AndAlso Not tbl.Columns.Contains("Number") Then
-                    tbl.Columns.Add("Number", GetType(String)).DefaultValue = ""
-                    For Each odtrEarlier As DataRow In tbl.Rows
-                        odtrEarlier("Number") = ""
-                    Next
-                End If
-                Dim odtrNew As DataRow = tbl.Rows.Add(pvteColumn(odtr, "Code"), pvteColumn(odtr, "Description"))
-                If tbl.Columns.Contains("Number") Then odtrNew("Number") = pvteColumn(odtr, "Number")
-            Next
-            dst.AcceptChanges()
-            dstDataset = dst
-        End SyncLock
-
-        Return True
-    End Function
-
-    ' The loadout note: szLOData = "envelope,truckCo,truckNo,containerNo,sealNo,dd-MM-yyyy
+        ' The loadout note: szLOData = "envelope,truckCo,truckNo,containerNo,sealNo,dd-MM-yyyy
     ' HH:mm:ss,loadoutTemp,tempRecorder"; img = the signatures (tables Driver, Prepared, PIPS of
     ' StartX, StartY, EndX, EndY). Kept in ContainerLoadouts with each signature as
     ' "x1 y1 x2 y2;...". False for an unknown envelope or truck company, a malformed szLOData or no
