@@ -1539,7 +1539,7 @@ Public Class MainMenu
         mfrmNSSBinReciept.OpenForm(tmrUserTimeOut)
     End Sub
 
-    Private Sub btnMessages_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnMessages_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMessages.Click
         OpenUserMessages()
     End Sub
 

@@ -509,8 +509,9 @@ Partial Public Class PalletList
         Try
 
             cmd = gcnn.CreateCommand
-            cmd.CommandText = "INSERT INTO tblPalletAcknowledgement(fldPalletNumber) VALUES(@PalletNumber)"
+            cmd.CommandText = "INSERT INTO tblPalletAcknowledgement(fldPalletNumber, fldDatabase) VALUES(@PalletNumber, @Database)"
             cmd.Parameters.Add(New SqlCeParameter("@PalletNumber", szPalletNumber))
+            cmd.Parameters.Add(New SqlCeParameter("@Database", gszDatabaseConnection))
 
             cmd.ExecuteNonQuery()
 

@@ -1065,7 +1065,7 @@ SaveDone:
 
             comm = cnn.CreateCommand
             comm.CommandText = "CREATE TABLE tblPalletAcknowledgement(fldPalletAcknowledgementID int IDENTITY(0,1) PRIMARY KEY, " & _
-                 " fldPallet nvarchar(10))"
+                 " fldPalletNumber nvarchar(10), fldDatabase nvarchar(255))"
             comm.ExecuteNonQuery()
             Return True
         Catch ex As SqlCeException
