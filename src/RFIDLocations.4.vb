@@ -126,6 +126,7 @@ Partial Public Class RFIDLocations
 
             Select Case szMode
                 Case RFIDModes.Locations.ToString
+                    TabControl1.SelectedIndex = 0
                 Case RFIDModes.Marshalling.ToString
                     TabControl1.SelectedIndex = 1
             End Select
@@ -163,7 +164,6 @@ Partial Public Class RFIDLocations
 
             If gobjSetting.IsCV31 Then ResizeScreenForCV31(Me, True, 322, 240, False)
 
-            Me.TabControl1.SelectedIndex = 0
             Me.Show()
 
             ' Listeners are created once per form instance, so reopening the form does not bind

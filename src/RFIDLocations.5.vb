@@ -830,6 +830,7 @@ Partial Public Class RFIDLocations
             oLocation.LocationHeight = txtHeight.Text
             oLocation.UserName = gszUserName
             oLocation.Database = gszDatabaseConnection
+            oLocation.LocationDateTime = Now
 
             ' If sending fails, the location is saved on the device instead. The message reports
             ' batched or sent, depending on which path succeeded.

@@ -93,9 +93,9 @@ Partial Public Class RFIDLocations
     Private Const mszStopListening As String = "terminate"
     ''' <summary>
     ''' A Visual Basic Collection is indexed from 1, so the first message is mcolMessages(1); adding
-    ''' a duplicate key throws. It stays Nothing until created.
+    ''' a duplicate key throws.
     ''' </summary>
-    Private mcolMessages As Collection      'Collection of messages transmitted from KiwiPlus
+    Private mcolMessages As New Collection      'Collection of messages transmitted from KiwiPlus
     Private mszMessage As String            ' Message transmitted from Kiwiplus
     Private mbIsThereAPalletOnTheForks As Boolean       'True if there is a pallet on the forks
     ''' <summary>
