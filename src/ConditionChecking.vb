@@ -274,11 +274,11 @@ Public Class ConditionChecking
 
             mszGUID = Guid.Empty.ToString
             ' Cancelling reference entry closes the form before the scanner is hooked up. Removing
-            ' a handler that was never added does nothing.
+            ' a handler that was never added does nothing. The form was never shown, so Close_Form
+            ' is raised for MainMenu to let it go.
             If BeginEnd.gobjSetting.UseCckReferenceNo Then
                 If ValidateCckRefNo() = 0 Then
-                    UnSetupScanner()
-                    Me.Close()
+                    CloseForm()
                     Exit Sub
                 End If
             End If
@@ -1000,6 +1000,7 @@ Public Class ConditionChecking
                             Else
                                 If Not BuildCCKDetailsString("PassWithoutDefects") Then Exit Sub
                             End If
+                            ClearForNewCheck()
                             cmbPackRunQty.SelectedIndex = 0
 
                             TabControl1.SelectedIndex = 0
