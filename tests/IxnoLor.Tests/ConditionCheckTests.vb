@@ -21,7 +21,7 @@ Public Class ConditionCheckTests
     Public Sub PassWithAPunctureTakesADonorAndSendsTheCheck()
         Dim frm As ConditionChecking = OpenConditionCheck()
         Using objDialogs As New cDialogs()
-            ScanSource(frm, "00031001")
+            ScanSource(frm, "00033001")
             Assert.Equal("33 1 HW CO 2025-W16 TE", TestSetup.Control(Of Label)(frm, "lblSourcePalletInfo").Text)
             TestSetup.Control(Of Button)(frm, "btnSourceNext").PerformClick()
             AddDefect(frm, "Puncture", "2")
@@ -30,13 +30,13 @@ Public Class ConditionCheckTests
             TestSetup.Control(Of Button)(frm, "btnPass").PerformClick()
             Assert.Equal(3, TestSetup.Control(Of TabControl)(frm, "TabControl1").SelectedIndex)
 
-            TestSetup.Control(Of TextBox)(frm, "txtDonorPallet").Text = "00031003"
+            TestSetup.Control(Of TextBox)(frm, "txtDonorPallet").Text = "00033003"
             TestSetup.Invoke(frm, "txtDonorPallet_KeyDown", Nothing, New KeyEventArgs(Keys.Enter))
             TestSetup.Control(Of Button)(frm, "btnConfirm").PerformClick()
 
-            Assert.Equal("Condition check saved: pallet 00031001 passed, sample 10, 1 defect(s), donor 00031003.", objDialogs.Text)
+            Assert.Equal("Condition check saved: pallet 00033001 passed, sample 10, 1 defect(s), donor 00033003.", objDialogs.Text)
             Assert.Equal("New", TestSetup.Control(Of Button)(frm, "btnConfirm").Text)
-            Assert.Equal(",4321,00031001,G1101,PR501,MA11,00031003,G1101,PR499,MA11,P,10,PU=2", ResultText(LastResult()))
+            Assert.Equal(",4321,00033001,G1101,PR501,MA11,00033003,G1101,PR499,MA11,P,10,PU=2", ResultText(LastResult()))
         End Using
     End Sub
 
@@ -44,12 +44,12 @@ Public Class ConditionCheckTests
     Public Sub PassWithoutDefectsThenPassWithADefectNeedingNoDonorSendsBoth()
         Dim frm As ConditionChecking = OpenConditionCheck()
         Using objDialogs As New cDialogs()
-            ScanSource(frm, "00031002")
+            ScanSource(frm, "00033002")
             TestSetup.Control(Of Button)(frm, "btnSourceNext").PerformClick()
             TestSetup.Control(Of Button)(frm, "btnDefectNext").PerformClick()
             AnswerPins(objDialogs, "9876")
             TestSetup.Control(Of Button)(frm, "btnPass").PerformClick()
-            Assert.Equal(",9876,00031002,G1201,PR601,MA21,,,,,P,10,", ResultText(LastResult()))
+            Assert.Equal(",9876,00033002,G1201,PR601,MA21,,,,,P,10,", ResultText(LastResult()))
 
             ' The same grower line again: it was checked a moment ago, and the user goes on.
             TestSetup.Control(Of Button)(frm, "btnSourceNext").PerformClick()
@@ -58,22 +58,22 @@ Public Class ConditionCheckTests
             AnswerPins(objDialogs, "9876")
             TestSetup.Control(Of Button)(frm, "btnPass").PerformClick()
 
-            Assert.Equal(",9876,00031002,G1201,PR601,MA21,,,,,P,10,SB=3", ResultText(LastResult()))
+            Assert.Equal(",9876,00033002,G1201,PR601,MA21,,,,,P,10,SB=3", ResultText(LastResult()))
             Assert.Equal(3, objDialogs.Messages.Count)
             Assert.StartsWith("This Grower Line was Condition Checked less than 3 days ago, continue?", objDialogs.Messages(1))
-            Assert.Equal("Condition check saved: pallet 00031002 passed, sample 10, 1 defect(s).", objDialogs.Messages(2))
+            Assert.Equal("Condition check saved: pallet 00033002 passed, sample 10, 1 defect(s).", objDialogs.Messages(2))
             Assert.Equal(0, TestSetup.Control(Of TabControl)(frm, "TabControl1").SelectedIndex)
         End Using
     End Sub
 
     <Theory>
-    <InlineData("1111|4321", "The PIN Number entered is invalid!" & vbCrLf & "Please enter a valid PIN Number. | Condition check saved: pallet 00031001 failed, sample 20, 1 defect(s).")>
+    <InlineData("1111|4321", "The PIN Number entered is invalid!" & vbCrLf & "Please enter a valid PIN Number. | Condition check saved: pallet 00033001 failed, sample 20, 1 defect(s).")>
     <InlineData("", "")>
     Public Sub FailAsksForAQCPinUntilOneIsValidOrTheUserCancels(ByVal szPins As String, ByVal szMessages As String)
         Dim frm As ConditionChecking = OpenConditionCheck()
         Dim nResults As Integer = ResultCount()
         Using objDialogs As New cDialogs()
-            ScanSource(frm, "00031001")
+            ScanSource(frm, "00033001")
             TestSetup.Control(Of ComboBox)(frm, "cmbPackRunQty").SelectedIndex = 1
             TestSetup.Control(Of Button)(frm, "btnSourceNext").PerformClick()
             AddDefect(frm, "Scarring", "4")
@@ -94,7 +94,7 @@ Public Class ConditionCheckTests
     Public Sub ADefectNeedsAQuantityWithinTheSampleAndIsAddedOnce(ByVal szQty As String, ByVal szMessage As String)
         Dim frm As ConditionChecking = OpenConditionCheck()
         Using objDialogs As New cDialogs()
-            ScanSource(frm, "00031002")
+            ScanSource(frm, "00033002")
             TestSetup.Control(Of Button)(frm, "btnSourceNext").PerformClick()
             AddDefect(frm, "Soft bruise", "3")
             AddDefect(frm, If(szQty = "1", "Soft bruise", "Scarring"), szQty)
@@ -119,13 +119,13 @@ Public Class ConditionCheckTests
     End Sub
 
     <Theory>
-    <InlineData("00031001", "Donor Pallet cannot be the same as the Source Pallet.")>
-    <InlineData("00031004", "The Donor pallet Class, Variety, Size and Grow Method are NOT the same as the Source pallet ones!")>
+    <InlineData("00033001", "Donor Pallet cannot be the same as the Source Pallet.")>
+    <InlineData("00033004", "The Donor pallet Class, Variety, Size and Grow Method are NOT the same as the Source pallet ones!")>
     Public Sub ADonorMustDifferFromTheSourceAndMatchItsFruit(ByVal szDonor As String, ByVal szMessage As String)
         Dim frm As ConditionChecking = OpenConditionCheck()
         Dim nResults As Integer = ResultCount()
         Using objDialogs As New cDialogs()
-            ScanSource(frm, "00031001")
+            ScanSource(frm, "00033001")
             TestSetup.Control(Of Button)(frm, "btnSourceNext").PerformClick()
             AddDefect(frm, "Stem end rot", "1")
             TestSetup.Control(Of Button)(frm, "btnDefectNext").PerformClick()
