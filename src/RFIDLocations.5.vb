@@ -805,6 +805,7 @@ Partial Public Class RFIDLocations
         Dim oLocation As cLocation
         Dim szPallet As String
         Dim szErrorMessage As String
+        Dim bOkToDelete As Boolean = False
 
         Try
             Cursor.Current = Cursors.WaitCursor
@@ -834,7 +835,7 @@ Partial Public Class RFIDLocations
 
             ' If sending fails, the location is saved on the device instead. The message reports
             ' batched or sent, depending on which path succeeded.
-            If SendLocation(oLocation, szErrorMessage, True, False) = False Then
+            If SendLocation(oLocation, szErrorMessage, bOkToDelete, False) = False OrElse Not bOkToDelete Then
                 If pvteLocationTransactionSave(szErrorMessage) = False Then
                     MsgBox("pvteLocationTransactionSave:" & szErrorMessage)
                 Else

@@ -87,6 +87,28 @@ Public Class RFIDLocationTests
                                     End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A pallet label scanned after a "Bad Tag" put-down at a row the server does not have: the
+    ''' server refuses it, so the location is kept on the device rather than lost.
+    ''' </summary>
+    <Fact>
+    Public Sub ScannedLocationTheServerRefusesIsKeptOnTheDevice()
+        pvteRun("btnRFIDLocations", Sub(frm, objDialogs)
+                                        Using objUdp As New UdpClient()
+                                            Dim bytData() As Byte = Encoding.ASCII.GetBytes("|A|09|2|T|D|||Bad Tag|||x")
+                                            objUdp.Send(bytData, bytData.Length, "127.0.0.1", 999)
+                                        End Using
+                                        Dim datUntil As Date = Now.AddSeconds(5)
+                                        Do While TestSetup.Control(Of TextBox)(frm, "txtPalletNumberL").Text <> "Bad Tag" AndAlso Now < datUntil
+                                            Application.DoEvents()
+                                            Threading.Thread.Sleep(20)
+                                        Loop
+                                        TestSetup.Control(Of TextBox)(frm, "txtPalletNumberL").Text = "00000000000100012345"
+
+                                        Assert.Equal(1, TestSetup.CountRows("tblLocation WHERE fldItem = '00012345' AND fldRoom = 'A' AND fldRow = '09'"))
+                                    End Sub)
+    End Sub
+
     ' --- helpers ---
 
     ' Logs on as manager to KIWI1, opens the form from the RFID tab's button, runs the check, then
