@@ -1196,7 +1196,8 @@ Public Class MainMenu
         Try
             RemoveAutoRF()
 
-            szCurrentPath = GetCurrentPath()
+            ' The database lives in the application folder or, after Copy Database To Persistent Storage, in permanent memory.
+            szCurrentPath = If(File.Exists(GetCurrentPath() & "\KiwiRF.sdf"), GetCurrentPath(), GetPermanentMemoryPath())
             szDbLocation = szCurrentPath & "\KiwiRF.sdf"
 
             CloseDatabase(gcnn)

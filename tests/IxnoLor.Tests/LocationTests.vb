@@ -177,4 +177,21 @@ Public Class LocationTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CompactDatabaseWorksOnTheDatabaseInPersistentStorage()
+        Using objDialogs As New cDialogs()
+            TestSetup.Control(Of MenuItem)(pvteLogOn(objDialogs), "MenuItem17").PerformClick() ' Copy Database To Persistent Storage, then logs out
+            Application.DoEvents()
+            Dim frmMenu As MainMenu = TestSetup.LogOn(TestSetup.OpenForm(Of Logon)(), "manager", "kiwi123", 0)
+            Dim szError As String = ""
+            Assert.True(New cLocation("", "A", "03", "4", "T", "00031019", Now, "manager", "KIWI1").SaveRecord(BeginEnd.gcnn, szError))
+            objDialogs.Messages.Clear()
+
+            TestSetup.Control(Of MenuItem)(frmMenu, "MenuItem6").PerformClick() ' Admin > Compact Database
+
+            Assert.Equal("", objDialogs.Text)
+            Assert.Equal(1, TestSetup.CountRows("tblLocation WHERE fldItem = '00031019'"))
+        End Using
+    End Sub
+
 End Class
