@@ -49,31 +49,31 @@ Partial Public Class KiwiPpcRfServer
 
             Dim szLastRFUser As String = ""
             For Each odtr As DataRow In pvteEnquiryMovements(szCode, szPallet)
-                If String.Equals(pvteEnquiryValue(odtr, "Mode"), "RF", StringComparison.OrdinalIgnoreCase) Then
-                    szLastRFUser = pvteEnquiryValue(odtr, "UserName")
+                If String.Equals(pvteColumn(odtr, "Mode"), "RF", StringComparison.OrdinalIgnoreCase) Then
+                    szLastRFUser = pvteColumn(odtr, "UserName")
                     Exit For
                 End If
             Next
 
-            tblPallet.Rows.Add(szPallet, pvteEnquiryValue(odtrPallet, "TempPC"), pvteEnquiryValue(odtrPallet, "Material"), _
-                pvteEnquiryValue(odtrPallet, "PackType"), pvteEnquiryValue(odtrPallet, "Size"), pvteEnquiryValue(odtrPallet, "Class"), _
-                pvteEnquiryValue(odtrPallet, "Variety"), pvteEnquiryValue(odtrPallet, "GrowMethod"), pvteEnquiryValue(odtrPallet, "Brand"), _
-                pvteEnquiryValue(odtrDetails, "HoldBlock"), pvteEnquiryValue(odtrDetails, "HoldMarket"), pvteEnquiryValue(odtrDetails, "HoldInt"), _
-                pvteEnquiryValue(odtrPallet, "PackIso"), pvteEnquiryValue(odtrPallet, "PackCount"), pvteEnquiryValue(odtrDetails, "CooledPacks"), _
-                pvteEnquiryValue(odtrDetails, "InstorePacks"), pvteEnquiryValue(odtrDetails, "EanPacks"), _
-                pvteEnquiryValue(odtrPallet, "Room") & pvteEnquiryValue(odtrPallet, "Row"), pvteEnquiryValue(odtrPallet, "Level"), _
-                pvteEnquiryValue(odtrPallet, "Position"), pvteEnquiryValue(odtrDetails, "DryMatter"), pvteEnquiryValue(odtrDetails, "CondIndr"), _
-                pvteEnquiryValue(odtrDetails, "StoreChar"), pvteEnquiryValue(odtrDetails, "LOPreload"), pvteEnquiryValue(odtrDetails, "LODelReq"), _
-                pvteEnquiryValue(odtrDetails, "OkUntilIso"), pvteEnquiryValue(odtrDetails, "CCPF"), pvteEnquiryValue(odtrDetails, "RepackStatus"), _
-                If(pvteEnquiryIsClient(szCode, "Garnevik"), "true", "false"), pvteEnquiryValue(odtrDetails, "LOPriority"), _
-                pvteEnquiryValue(odtrDetails, "Maturity"), szLastRFUser, pvteEnquiryValue(odtrDetails, "LOReference"), _
-                pvteEnquiryValue(odtrDetails, "LOPreallocOrder"))
+            tblPallet.Rows.Add(szPallet, pvteColumn(odtrPallet, "TempPC"), pvteColumn(odtrPallet, "Material"), _
+                pvteColumn(odtrPallet, "PackType"), pvteColumn(odtrPallet, "Size"), pvteColumn(odtrPallet, "Class"), _
+                pvteColumn(odtrPallet, "Variety"), pvteColumn(odtrPallet, "GrowMethod"), pvteColumn(odtrPallet, "Brand"), _
+                pvteColumn(odtrDetails, "HoldBlock"), pvteColumn(odtrDetails, "HoldMarket"), pvteColumn(odtrDetails, "HoldInt"), _
+                pvteColumn(odtrPallet, "PackIso"), pvteColumn(odtrPallet, "PackCount"), pvteColumn(odtrDetails, "CooledPacks"), _
+                pvteColumn(odtrDetails, "InstorePacks"), pvteColumn(odtrDetails, "EanPacks"), _
+                pvteColumn(odtrPallet, "Room") & pvteColumn(odtrPallet, "Row"), pvteColumn(odtrPallet, "Level"), _
+                pvteColumn(odtrPallet, "Position"), pvteColumn(odtrDetails, "DryMatter"), pvteColumn(odtrDetails, "CondIndr"), _
+                pvteColumn(odtrDetails, "StoreChar"), pvteColumn(odtrDetails, "LOPreload"), pvteColumn(odtrDetails, "LODelReq"), _
+                pvteColumn(odtrDetails, "OkUntilIso"), pvteColumn(odtrDetails, "CCPF"), pvteColumn(odtrDetails, "RepackStatus"), _
+                If(pvteEnquiryIsClient(szCode, "Garnevik"), "true", "false"), pvteColumn(odtrDetails, "LOPriority"), _
+                pvteColumn(odtrDetails, "Maturity"), szLastRFUser, pvteColumn(odtrDetails, "LOReference"), _
+                pvteColumn(odtrDetails, "LOPreallocOrder"))
 
             For Each odtr As DataRow In pvteEnquiryRows("PalletGrowers", szCode, szPallet)
-                tblGrowers.Rows.Add(pvteEnquiryValue(odtr, "Grower"), pvteEnquiryValue(odtr, "Packs"), pvteEnquiryValue(odtr, "LOPriority"), _
-                    pvteEnquiryValue(odtr, "DryMatter"), pvteEnquiryValue(odtr, "StoreChar"), pvteEnquiryValue(odtr, "MatArea"), _
-                    pvteEnquiryValue(odtr, "Maturity"), pvteEnquiryValue(odtr, "Protocol"), pvteEnquiryValue(odtr, "OkUntilIso"), _
-                    pvteEnquiryValue(odtr, "PackIso"))
+                tblGrowers.Rows.Add(pvteColumn(odtr, "Grower"), pvteColumn(odtr, "Packs"), pvteColumn(odtr, "LOPriority"), _
+                    pvteColumn(odtr, "DryMatter"), pvteColumn(odtr, "StoreChar"), pvteColumn(odtr, "MatArea"), _
+                    pvteColumn(odtr, "Maturity"), pvteColumn(odtr, "Protocol"), pvteColumn(odtr, "OkUntilIso"), _
+                    pvteColumn(odtr, "PackIso"))
             Next
 
             Dim colTemps As List(Of DataRow) = pvteEnquiryRows("PalletTemps", szCode, szPallet) _
@@ -84,7 +84,7 @@ Partial Public Class KiwiPpcRfServer
                 tblTemps.Columns.Add("probe", GetType(String))
                 tblTemps.Columns.Add("temp", GetType(String))
                 For Each odtr As DataRow In colTemps
-                    tblTemps.Rows.Add(pvteEnquiryDate(odtr("Taken")), pvteEnquiryValue(odtr, "Probe"), _
+                    tblTemps.Rows.Add(pvteEnquiryDate(odtr("Taken")), pvteColumn(odtr, "Probe"), _
                         CDec(odtr("Temp")).ToString("0.0", CultureInfo.InvariantCulture))
                 Next
             End If
@@ -112,9 +112,9 @@ Partial Public Class KiwiPpcRfServer
             Dim odtrPallet As DataRow = pvteEnquiryFindPallet(szDatabase, szPalletNumber, szErrorMessage)
             If odtrPallet Is Nothing Then Return False
             For Each odtr As DataRow In pvteEnquiryMovements(CStr(odtrPallet("Database")), CStr(odtrPallet("Pallet"))).Take(10)
-                tbl.Rows.Add(pvteEnquiryValue(odtr, "Room") & pvteEnquiryValue(odtr, "Row"), pvteEnquiryValue(odtr, "Level"), _
-                    pvteEnquiryValue(odtr, "Position"), pvteEnquiryDate(odtr("Moved")), pvteEnquiryValue(odtr, "UserName"), _
-                    pvteEnquiryValue(odtr, "Mode"))
+                tbl.Rows.Add(pvteColumn(odtr, "Room") & pvteColumn(odtr, "Row"), pvteColumn(odtr, "Level"), _
+                    pvteColumn(odtr, "Position"), pvteEnquiryDate(odtr("Moved")), pvteColumn(odtr, "UserName"), _
+                    pvteColumn(odtr, "Mode"))
             Next
         End SyncLock
 
@@ -134,9 +134,9 @@ Partial Public Class KiwiPpcRfServer
             Dim odtrPallet As DataRow = pvteEnquiryFindPallet(szDatabase, szPallet, szErrorMessage)
             If odtrPallet Is Nothing Then Return False
             Dim odtrDetails As DataRow = pvteEnquiryRows("PalletEnquiry", CStr(odtrPallet("Database")), CStr(odtrPallet("Pallet"))).FirstOrDefault()
-            szPalletData = CStr(odtrPallet("Pallet")) & "|" & pvteEnquiryValue(odtrPallet, "PackType") & "|" & _
-                pvteEnquiryValue(odtrPallet, "Size") & "|" & pvteEnquiryValue(odtrDetails, "LOPriority") & "," & _
-                pvteEnquiryValue(odtrPallet, "Variety") & "," & pvteEnquiryValue(odtrDetails, "Maturity")
+            szPalletData = CStr(odtrPallet("Pallet")) & "|" & pvteColumn(odtrPallet, "PackType") & "|" & _
+                pvteColumn(odtrPallet, "Size") & "|" & pvteColumn(odtrDetails, "LOPriority") & "," & _
+                pvteColumn(odtrPallet, "Variety") & "," & pvteColumn(odtrDetails, "Maturity")
         End SyncLock
 
         Return True
@@ -166,19 +166,13 @@ Partial Public Class KiwiPpcRfServer
     Private Shared Function pvteEnquiryRows(ByVal szTable As String, ByVal szCode As String, ByVal szPallet As String) As IEnumerable(Of DataRow)
         If Not cServerData.Data.Tables.Contains(szTable) Then Return New DataRow() {}
         Return cServerData.Data.Tables(szTable).Rows.Cast(Of DataRow)().Where(Function(odtr) _
-            String.Equals(pvteEnquiryValue(odtr, "Database"), szCode, StringComparison.OrdinalIgnoreCase) AndAlso _
-            pvteEnquiryValue(odtr, "Pallet") = szPallet)
+            String.Equals(pvteColumn(odtr, "Database"), szCode, StringComparison.OrdinalIgnoreCase) AndAlso _
+            pvteColumn(odtr, "Pallet") = szPallet)
     End Function
 
     ' The pallet's movements, newest first.
     Private Shared Function pvteEnquiryMovements(ByVal szCode As String, ByVal szPallet As String) As IEnumerable(Of DataRow)
         Return pvteEnquiryRows("PalletMovements", szCode, szPallet).OrderByDescending(Function(odtr) CDate(odtr("Moved")))
-    End Function
-
-    ' A column's value as text; "" for a missing row or a null.
-    Private Shared Function pvteEnquiryValue(ByVal odtr As DataRow, ByVal szColumn As String) As String
-        If odtr Is Nothing OrElse Not odtr.Table.Columns.Contains(szColumn) OrElse odtr.IsNull(szColumn) Then Return ""
-        Return Convert.ToString(odtr(szColumn), CultureInfo.InvariantCulture)
     End Function
 
     Private Shared Function pvteEnquiryDate(ByVal objValue As Object) As String

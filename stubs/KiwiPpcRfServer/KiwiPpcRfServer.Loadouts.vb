@@ -353,12 +353,6 @@ Partial Public Class KiwiPpcRfServer
         Return String.Equals(CStr(objValue).Trim(), CStr(objOther).Trim(), StringComparison.OrdinalIgnoreCase)
     End Function
 
-    ' A column of a row as text, "" for no row or no value.
-    Private Shared Function pvteColumn(ByVal odtr As DataRow, ByVal szColumn As String) As String
-        If odtr Is Nothing OrElse Not odtr.Table.Columns.Contains(szColumn) OrElse odtr.IsNull(szColumn) Then Return ""
-        Return CStr(odtr(szColumn))
-    End Function
-
     ' The Envelopes row of the database and envelope, or False with the reason.
     Private Shared Function pvteFindEnvelope(ByVal szDatabase As String, ByVal szEnvelope As String, ByRef odtrEnvelope As DataRow, ByRef szErrorMessage As String) As Boolean
         Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)

@@ -36,9 +36,9 @@ Partial Public Class KiwiPpcRfServer
             Dim odtrRow As DataRow = Nothing
             Dim szRoomFound As String = Nothing
             For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "Rows")
-                If String.Equals(pvteField(odtr, "Room"), szRoomCode, StringComparison.OrdinalIgnoreCase) Then
-                    szRoomFound = pvteField(odtr, "Room")
-                    If String.Equals(pvteField(odtr, "Row"), szRowCode, StringComparison.OrdinalIgnoreCase) Then odtrRow = odtr
+                If String.Equals(pvteColumn(odtr, "Room"), szRoomCode, StringComparison.OrdinalIgnoreCase) Then
+                    szRoomFound = pvteColumn(odtr, "Room")
+                    If String.Equals(pvteColumn(odtr, "Row"), szRowCode, StringComparison.OrdinalIgnoreCase) Then odtrRow = odtr
                 End If
             Next
             If szRoomFound Is Nothing Then
@@ -61,7 +61,7 @@ Partial Public Class KiwiPpcRfServer
             End If
 
             odtrPallet("Room") = szRoomFound
-            odtrPallet("Row") = If(odtrRow Is Nothing, "", pvteField(odtrRow, "Row"))
+            odtrPallet("Row") = If(odtrRow Is Nothing, "", pvteColumn(odtrRow, "Row"))
             odtrPallet("Level") = szHeightCode.ToUpperInvariant()
             odtrPallet("Position") = szColumnCode
             ' The move, for the pallet's last transactions (GetLastTenTransactions).
@@ -132,8 +132,8 @@ Partial Public Class KiwiPpcRfServer
                 Dim bExcluded As Boolean = False
                 For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "Pallets")
                     If odtr Is odtrPallet OrElse _
-                       Not String.Equals(pvteField(odtr, "Room"), pvteField(odtrRow, "Room"), StringComparison.OrdinalIgnoreCase) OrElse _
-                       Not String.Equals(pvteField(odtr, "Row"), pvteField(odtrRow, "Row"), StringComparison.OrdinalIgnoreCase) Then Continue For
+                       Not String.Equals(pvteColumn(odtr, "Room"), pvteColumn(odtrRow, "Room"), StringComparison.OrdinalIgnoreCase) OrElse _
+                       Not String.Equals(pvteColumn(odtr, "Row"), pvteColumn(odtrRow, "Row"), StringComparison.OrdinalIgnoreCase) Then Continue For
                     nPallets += 1
                     If Not pvteSameFruit(odtr, odtrPallet, New String() {"Variety", "Size", "PackType"}) Then nMixed += 1
                     If Not pvteSameFruit(odtr, odtrPallet, szChecked.ToArray()) Then bExcluded = True
@@ -143,7 +143,7 @@ Partial Public Class KiwiPpcRfServer
 
                 Dim szPriority As String = "2"
                 For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "RoomLoadPriority")
-                    If String.Equals(pvteField(odtr, "Room"), pvteField(odtrRow, "Room"), StringComparison.OrdinalIgnoreCase) Then szPriority = pvteField(odtr, "Priority")
+                    If String.Equals(pvteColumn(odtr, "Room"), pvteColumn(odtrRow, "Room"), StringComparison.OrdinalIgnoreCase) Then szPriority = pvteColumn(odtr, "Priority")
                 Next
                 If szPriority <> "3" AndAlso nPallets > 0 AndAlso nMixed = 0 Then szPriority = "1"
                 tbl.Rows.Add(CStr(odtrRow("Room")), CStr(odtrRow("Row")), nFree, nMixed, szPriority)
@@ -169,7 +169,7 @@ Partial Public Class KiwiPpcRfServer
         Dim szPallet As String = pvteText(szItem)
         If szPallet.Length = 20 Then szPallet = szPallet.Substring(12, 8)
         For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "Pallets")
-            If String.Equals(pvteField(odtr, "Pallet"), szPallet, StringComparison.OrdinalIgnoreCase) Then Return odtr
+            If String.Equals(pvteColumn(odtr, "Pallet"), szPallet, StringComparison.OrdinalIgnoreCase) Then Return odtr
         Next
         Return Nothing
     End Function
@@ -177,20 +177,14 @@ Partial Public Class KiwiPpcRfServer
     Private Shared Function pvteLevels(ByVal odtrRow As DataRow) As String()
         Dim colLevels As New List(Of String)
         For Each szColumn As String In New String() {"LevelTop", "LevelMiddle", "LevelBottom"}
-            If pvteField(odtrRow, szColumn).Length > 0 Then colLevels.Add(pvteField(odtrRow, szColumn).ToUpperInvariant())
+            If pvteColumn(odtrRow, szColumn).Length > 0 Then colLevels.Add(pvteColumn(odtrRow, szColumn).ToUpperInvariant())
         Next
         Return colLevels.ToArray()
     End Function
 
-    ' A column's text, "" for a null.
-    Private Shared Function pvteField(ByVal odtr As DataRow, ByVal szColumn As String) As String
-        If odtr.IsNull(szColumn) Then Return ""
-        Return CStr(odtr(szColumn))
-    End Function
-
     Private Shared Function pvteSameFruit(ByVal odtrA As DataRow, ByVal odtrB As DataRow, ByVal szColumns() As String) As Boolean
         For Each szColumn As String In szColumns
-            If Not String.Equals(pvteField(odtrA, szColumn), pvteField(odtrB, szColumn), StringComparison.OrdinalIgnoreCase) Then Return False
+            If Not String.Equals(pvteColumn(odtrA, szColumn), pvteColumn(odtrB, szColumn), StringComparison.OrdinalIgnoreCase) Then Return False
         Next
         Return True
     End Function

@@ -47,4 +47,10 @@ Partial Public Class KiwiPpcRfServer
         Return "Database '" & pvteText(szDatabase) & "' is not known to the server."
     End Function
 
+    ' A column of a row as text; "" for no row, no such column or a null. Shared by the job groups.
+    Private Shared Function pvteColumn(ByVal odtr As DataRow, ByVal szColumn As String) As String
+        If odtr Is Nothing OrElse Not odtr.Table.Columns.Contains(szColumn) OrElse odtr.IsNull(szColumn) Then Return ""
+        Return Convert.ToString(odtr(szColumn), System.Globalization.CultureInfo.InvariantCulture)
+    End Function
+
 End Class
