@@ -20,8 +20,7 @@ Public Class BinTests
     ''' location download) are answered Yes and No, and their texts are dropped.
     ''' </summary>
     Private Function pvteLogOnManager(ByVal objDialogs As cDialogs) As MainMenu
-        TestSetup.NewDevice(mobjServer.Url, True)
-        Dim frmMenu As MainMenu = TestSetup.LogOn(TestSetup.StartProgram(), "manager", "kiwi123", 1)
+        Dim frmMenu As MainMenu = TestSetup.LogOnOnline(mobjServer.Url, "manager", "kiwi123", 1)
         objDialogs.Messages.Clear()
         Return frmMenu
     End Function

@@ -164,9 +164,8 @@ Public Class ConditionCheckTests
     ' Opens Condition Check from a new device logged on as manager, on database KIWI1.
     ' (The first logon of a device tells that it moved to the database's site.)
     Private Function OpenConditionCheck() As ConditionChecking
-        TestSetup.NewDevice(mobjServer.Url, True)
         Using objDialogs As New cDialogs()
-            Dim frmMenu As MainMenu = TestSetup.LogOn(TestSetup.StartProgram(), "manager", "kiwi123", 0)
+            Dim frmMenu As MainMenu = TestSetup.LogOnOnline(mobjServer.Url, "manager", "kiwi123", 0)
             TestSetup.Control(Of Button)(frmMenu, "btnConditionChecking").PerformClick()
             Application.DoEvents()
         End Using

@@ -19,10 +19,9 @@ Public Class LoadoutTests
     ' Logs on online as manager (all rights) to KIWI1, answering the logon's questions with their
     ' first button, and returns the main menu showing its Loadouts tab.
     Private Function pvteLogOn() As MainMenu
-        TestSetup.NewDevice(mobjServer.Url, True)
         Dim frmMenu As MainMenu
         Using objDialogs As New cDialogs()
-            frmMenu = TestSetup.LogOn(TestSetup.StartProgram(), "manager", "kiwi123", 0)
+            frmMenu = TestSetup.LogOnOnline(mobjServer.Url, "manager", "kiwi123", 0)
         End Using
         Assert.NotNull(frmMenu)
         TestSetup.Control(Of TabControl)(frmMenu, "tabRF").SelectedIndex = 4

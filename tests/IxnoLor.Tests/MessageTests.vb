@@ -115,8 +115,7 @@ Public Class MessageTests
     ' --- helpers ---
 
     Private Function pvteLogOn() As MainMenu
-        TestSetup.NewDevice(mobjServer.Url, True)
-        Dim frmMenu As MainMenu = TestSetup.LogOn(TestSetup.StartProgram(), "manager", "kiwi123", 0)
+        Dim frmMenu As MainMenu = TestSetup.LogOnOnline(mobjServer.Url, "manager", "kiwi123", 0)
         Assert.NotNull(frmMenu)
         Return frmMenu
     End Function

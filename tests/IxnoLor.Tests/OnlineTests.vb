@@ -93,9 +93,8 @@ Public Class OnlineTests
 
     <Fact>
     Public Sub OnlineLogonWithAWrongPasswordIsRefused()
-        TestSetup.NewDevice(mobjServer.Url, True)
         Using objDialogs As New cDialogs()
-            Dim frmMenu As MainMenu = TestSetup.LogOn(TestSetup.StartProgram(), "manager", "kiwi12", 0)
+            Dim frmMenu As MainMenu = TestSetup.LogOnOnline(mobjServer.Url, "manager", "kiwi12", 0)
 
             Assert.Null(frmMenu)
             Assert.Equal(INVALID_LOGON, objDialogs.Text)
@@ -108,9 +107,8 @@ Public Class OnlineTests
     <InlineData("Yes", 3, "2")>
     <InlineData("No", 0, "0")>
     Public Sub NewLocationsOfferedAtLogonAreDownloadedIntoTblRowWhenTaken(ByVal szAnswer As String, ByVal nRows As Integer, ByVal szVersion As String)
-        TestSetup.NewDevice(mobjServer.Url, True)
         Using objDialogs As New cDialogs("Yes", szAnswer)
-            Dim frmMenu As MainMenu = TestSetup.LogOn(TestSetup.StartProgram(), "checker", "check9", 1)
+            Dim frmMenu As MainMenu = TestSetup.LogOnOnline(mobjServer.Url, "checker", "check9", 1)
 
             Assert.NotNull(frmMenu)
             Assert.Equal("The device has moved from NONE to SGAR02, is this correct? | " &
@@ -223,9 +221,8 @@ Public Class OnlineTests
     ' Starts a fresh device that knows the stand-in's address and logs on, answering the site
     ' change and new-locations questions with szAnswers.
     Private Function pvteLogOn(ByVal szUser As String, ByVal szPassword As String, ByVal nDatabase As Integer, ParamArray szAnswers() As String) As MainMenu
-        TestSetup.NewDevice(mobjServer.Url, True)
         Using objDialogs As New cDialogs(szAnswers)
-            Return TestSetup.LogOn(TestSetup.StartProgram(), szUser, szPassword, nDatabase)
+            Return TestSetup.LogOnOnline(mobjServer.Url, szUser, szPassword, nDatabase)
         End Using
     End Function
 

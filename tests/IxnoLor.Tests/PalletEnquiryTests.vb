@@ -19,8 +19,7 @@ Public Class PalletEnquiryTests
 
     ' Logs on online (the logon's questions answered with their first button) and returns MainMenu.
     Private Function pvteLogOn(ByVal szUser As String, ByVal szPassword As String, ByVal nDatabase As Integer) As MainMenu
-        TestSetup.NewDevice(mobjServer.Url, True)
-        Return TestSetup.LogOn(TestSetup.StartProgram(), szUser, szPassword, nDatabase)
+        Return TestSetup.LogOnOnline(mobjServer.Url, szUser, szPassword, nDatabase)
     End Function
 
     ' Logs on with pvteLogOn and forgets the logon's questions.

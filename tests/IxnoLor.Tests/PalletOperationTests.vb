@@ -19,10 +19,9 @@ Public Class PalletOperationTests
 
     ' Starts the program in coverage, logs on as manager to KIWI1, and clicks the MainMenu button.
     Private Function pvteOpen(Of T As Form)(ByVal szButton As String) As T
-        TestSetup.NewDevice(mobjServer.Url, True)
         Dim frmMenu As MainMenu
         Using objDialogs As New cDialogs("Yes", "Yes")  ' the site change and the locations download
-            frmMenu = TestSetup.LogOn(TestSetup.StartProgram(), "manager", "kiwi123", 0)
+            frmMenu = TestSetup.LogOnOnline(mobjServer.Url, "manager", "kiwi123", 0)
         End Using
         Assert.NotNull(frmMenu)
         Dim btn As Button = TestSetup.Control(Of Button)(frmMenu, szButton)

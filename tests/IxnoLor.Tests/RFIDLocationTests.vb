@@ -115,8 +115,7 @@ Public Class RFIDLocationTests
     ' closes the form and logs off (which stops the UDP listeners for the next test).
     Private Sub pvteRun(ByVal szButton As String, ByVal objCheck As Action(Of RFIDLocations, cDialogs))
         Using objDialogs As New cDialogs()
-            TestSetup.NewDevice(mobjServer.Url, True)
-            Dim frmMenu As MainMenu = TestSetup.LogOn(TestSetup.StartProgram(), "manager", "kiwi123", 0)
+            Dim frmMenu As MainMenu = TestSetup.LogOnOnline(mobjServer.Url, "manager", "kiwi123", 0)
             Assert.NotNull(frmMenu)
             Dim frm As RFIDLocations = Nothing
             Try

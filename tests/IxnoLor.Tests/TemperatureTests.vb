@@ -194,9 +194,8 @@ Public Class TemperatureTests
 
     ' A new device logged on as manager on KIWI1 (Melnotia, Marshall Road).
     Private Function LogOnManager() As MainMenu
-        TestSetup.NewDevice(mobjServer.Url, True)
         Using objDialogs As New cDialogs()
-            Return TestSetup.LogOn(TestSetup.StartProgram(), "manager", "kiwi123", 0)
+            Return TestSetup.LogOnOnline(mobjServer.Url, "manager", "kiwi123", 0)
         End Using
     End Function
 

@@ -51,6 +51,14 @@ Public Module TestSetup
         Return OpenForm(Of MainMenu)()
     End Function
 
+    ''' <summary>
+    ''' A new device that knows the web service at szUrl and is in RF coverage, logged on.
+    ''' </summary>
+    Public Function LogOnOnline(ByVal szUrl As String, ByVal szUser As String, ByVal szPassword As String, ByVal nDatabase As Integer) As MainMenu
+        NewDevice(szUrl, True)
+        Return LogOn(StartProgram(), szUser, szPassword, nDatabase)
+    End Function
+
     Public Function OpenForm(Of T As Form)() As T
         Return Application.OpenForms.Cast(Of Form)().OfType(Of T)().LastOrDefault()
     End Function
