@@ -991,6 +991,7 @@ SaveDone:
 
             gridStyle.GridColumnStyles.Add(column0)
         Next
+        grd.TableStyles.Clear()
         grd.TableStyles.Add(gridStyle)
     End Sub
     Public Shared Sub FormatAGrid(ByVal dt As DataTable, ByVal grd As DataGrid)

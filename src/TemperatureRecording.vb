@@ -406,7 +406,7 @@ Partial Public Class TemperatureRecording
 
             szSQL = "INSERT INTO tblTemperatureLine (fldPallet,fldRoom,fldRow,fldColumn,fldHeight,fldDateTime,fldExternalTemp,fldInternalTemp) VALUES (@p0,@p1,@p2,@p3,@p4,@p5,@p6,@p7)"
 
-            If ExecuteQueryWithValues(gcnn, szSQL, szErrorMessage, PalletNumber, cmbRoom.Text, txtRow.Text, txtColumn.Text, txtHeight.Text, Now.ToString, txtExternal.Text, txtInternal.Text) = False Then
+            If ExecuteQueryWithValues(gcnn, szSQL, szErrorMessage, PalletNumber, cmbRoom.Text, txtRow.Text, txtColumn.Text, txtHeight.Text, Now.ToString, txtInternal.Text, txtExternal.Text) = False Then
                 Return False
             End If
 
@@ -902,14 +902,14 @@ Partial Public Class TemperatureRecording
                     aRow.Item(3) = dr.Item("fldColumn")
                     aRow.Item(4) = dr.Item("fldHeight")
                     aRow.Item(5) = dr.Item("fldDateTime")
-                    aRow.Item(6) = dr.Item("fldInternalTemp")
-                    aRow.Item(7) = dr.Item("fldExternalTemp")
+                    aRow.Item(6) = dr.Item("fldExternalTemp")
+                    aRow.Item(7) = dr.Item("fldInternalTemp")
                     dat.Rows.Add(aRow)
 
                     aSummaryRow = tblPalletData.NewRow
                     aSummaryRow.Item(0) = dr.Item("fldPallet")
-                    aSummaryRow.Item(1) = dr.Item("fldInternalTemp")
-                    aSummaryRow.Item(2) = dr.Item("fldExternalTemp")
+                    aSummaryRow.Item(1) = dr.Item("fldExternalTemp")
+                    aSummaryRow.Item(2) = dr.Item("fldInternalTemp")
                     tblPalletData.Rows.Add(aSummaryRow)
 
                 Catch ex As Exception

@@ -77,6 +77,9 @@ Public Class BinTests
             TestSetup.Control(Of Button)(frm, "btnBinList").PerformClick()
             Application.DoEvents()
             Assert.Equal(2, TestSetup.Control(Of ComboBox)(frm, "cmbBinListDockets").Items.Count)
+            ' The second docket chosen shows its own bin.
+            TestSetup.Control(Of ComboBox)(frm, "cmbBinListDockets").SelectedIndex = 1
+            Assert.Equal("0077000003", CType(TestSetup.Control(Of DataGrid)(frm, "grdBinList").DataSource, System.Data.DataTable).Rows(0)("fldBinNumber"))
             TestSetup.Control(Of Button)(frm, "btnBinListProcessDockets").PerformClick()
             Application.DoEvents()
             TestSetup.Control(Of Button)(frm, "btnConvertToFile").PerformClick()
@@ -118,6 +121,9 @@ Public Class BinTests
             TestSetup.Control(Of TabControl)(frm, "TabControl1").SelectedIndex = 1
             Application.DoEvents()
             Assert.Equal(2, TestSetup.Control(Of ComboBox)(frm, "cmbBinListDockets").Items.Count)
+            ' The second docket chosen shows its own bin.
+            TestSetup.Control(Of ComboBox)(frm, "cmbBinListDockets").SelectedIndex = 1
+            Assert.Equal("0042145220", CType(TestSetup.Control(Of DataGrid)(frm, "grdBinList").DataSource, System.Data.DataTable).Rows(0)("fldBinNumber"))
             TestSetup.Control(Of Button)(frm, "btnBinListProcessDockets").PerformClick()
             Application.DoEvents()
             TestSetup.Control(Of Button)(frm, "btnConvertToFile").PerformClick()

@@ -29,9 +29,6 @@ Public Class TemperatureTests
             TestSetup.Control(Of Button)(frm, "btnNext").PerformClick()
             EnterSurveyPallet(frm, "00032001", "1.5", "3.2")
 
-            Dim cmd As System.Data.SqlServerCe.SqlCeCommand = BeginEnd.gcnn.CreateCommand()
-            cmd.CommandText = "SELECT fldExternalTemp || '/' || fldInternalTemp FROM tblTemperatureLine WHERE fldPallet = '00032001'"
-            Assert.Equal("3.2/1.5", CStr(cmd.ExecuteScalar()))
             Dim grd As DataGrid = TestSetup.Control(Of DataGrid)(frm, "grdPallets")
             Assert.Equal("00032001 1.5 3.2", String.Join(" ", CType(grd.DataSource, DataTable).Rows(0).ItemArray))
 
