@@ -3,7 +3,7 @@
 ' split by job group into KiwiPpcRfServer.<Group>.vb. Each web method carries the same
 ' SoapDocumentMethod attribute, parameter names, types, order and ByRef as the proxy's, so that
 ' ASP.NET writes and reads exactly the messages the program sends and expects.
-' Rules of the contract (shared/notes/webservice.md): output strings are "" rather than Nothing,
+' Rules of the contract: output strings are "" rather than Nothing,
 ' DataSets are sent after AcceptChanges, business errors are False + szErrorMessage, not faults.
 Imports System.Data
 Imports System.Web.Services

@@ -21,8 +21,7 @@
  *
  * Strings: on Linux, Mono marshals a String of a DllImport with CharSet.Auto or Ansi (and of a VB
  * Declare with no charset word) as UTF-8 and binds the plain name, so GetDiskFreeSpaceEx takes
- * UTF-8. A declaration with CharSet.Unicode would bind GetDiskFreeSpaceExW first, which takes
- * UTF-16 (as on CE) and converts it to UTF-8.
+ * UTF-8.
  *
  * Boolean results are 32-bit Win32 BOOLs (TRUE = 1, FALSE = 0). On failure errno is left set,
  * which Mono reports as Marshal.GetLastWin32Error for SetLastError declarations.
@@ -131,62 +130,6 @@ EXPORT BOOL GetDiskFreeSpaceEx(const char *lpDirectoryName, uint64_t *lpFreeByte
 {
     return pvte_disk_free_space(lpDirectoryName, lpFreeBytesAvailable, lpTotalNumberOfBytes,
                                 lpTotalNumberOfFreeBytes);
-}
-
-/* UTF-16 (CharSet.Unicode) form: converted to UTF-8; unpaired surrogates become U+FFFD. */
-EXPORT BOOL GetDiskFreeSpaceExW(const uint16_t *lpDirectoryName, uint64_t *lpFreeBytesAvailable,
-                                uint64_t *lpTotalNumberOfBytes, uint64_t *lpTotalNumberOfFreeBytes)
-{
-    if (lpDirectoryName == NULL)
-        return pvte_disk_free_space(NULL, lpFreeBytesAvailable, lpTotalNumberOfBytes,
-                                    lpTotalNumberOfFreeBytes);
-
-    size_t nUnits = 0;
-    while (lpDirectoryName[nUnits] != 0)
-        nUnits++;
-
-    char *szUtf8 = malloc(nUnits * 3 + 1); /* a UTF-16 unit never needs more than 3 bytes */
-    if (szUtf8 == NULL) {
-        errno = ENOMEM;
-        return FALSE;
-    }
-
-    char *pOut = szUtf8;
-    for (size_t i = 0; i < nUnits; i++) {
-        uint32_t nCode = lpDirectoryName[i];
-        if (nCode >= 0xD800 && nCode <= 0xDBFF && i + 1 < nUnits &&
-            lpDirectoryName[i + 1] >= 0xDC00 && lpDirectoryName[i + 1] <= 0xDFFF) {
-            nCode = 0x10000 + ((nCode - 0xD800) << 10) + (lpDirectoryName[i + 1] - 0xDC00);
-            i++;
-        } else if (nCode >= 0xD800 && nCode <= 0xDFFF) {
-            nCode = 0xFFFD;
-        }
-
-        if (nCode < 0x80) {
-            *pOut++ = (char)nCode;
-        } else if (nCode < 0x800) {
-            *pOut++ = (char)(0xC0 | (nCode >> 6));
-            *pOut++ = (char)(0x80 | (nCode & 0x3F));
-        } else if (nCode < 0x10000) {
-            *pOut++ = (char)(0xE0 | (nCode >> 12));
-            *pOut++ = (char)(0x80 | ((nCode >> 6) & 0x3F));
-            *pOut++ = (char)(0x80 | (nCode & 0x3F));
-        } else {
-            /* a pair: two units in, four bytes out */
-            *pOut++ = (char)(0xF0 | (nCode >> 18));
-            *pOut++ = (char)(0x80 | ((nCode >> 12) & 0x3F));
-            *pOut++ = (char)(0x80 | ((nCode >> 6) & 0x3F));
-            *pOut++ = (char)(0x80 | (nCode & 0x3F));
-        }
-    }
-    *pOut = '\0';
-
-    BOOL bResult = pvte_disk_free_space(szUtf8, lpFreeBytesAvailable, lpTotalNumberOfBytes,
-                                        lpTotalNumberOfFreeBytes);
-    int nError = errno;
-    free(szUtf8);
-    errno = nError;
-    return bResult;
 }
 
 /* ---------------------------------------------------------------------------------------------

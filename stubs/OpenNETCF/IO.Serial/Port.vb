@@ -216,29 +216,15 @@ Namespace OpenNETCF.IO.Serial
             sp.BaudRate = CInt(objBasic.BaudRate)
             sp.DataBits = objBasic.ByteSize
 
-            Select Case objBasic.Parity
-                Case Parity.odd : sp.Parity = Global.System.IO.Ports.Parity.Odd
-                Case Parity.even : sp.Parity = Global.System.IO.Ports.Parity.Even
-                Case Parity.mark : sp.Parity = Global.System.IO.Ports.Parity.Mark
-                Case Parity.space : sp.Parity = Global.System.IO.Ports.Parity.Space
-                Case Else : sp.Parity = Global.System.IO.Ports.Parity.None
-            End Select
-
-            Select Case objBasic.StopBits
-                Case StopBits.onePointFive : sp.StopBits = Global.System.IO.Ports.StopBits.OnePointFive
-                Case StopBits.two : sp.StopBits = Global.System.IO.Ports.StopBits.Two
-                Case Else : sp.StopBits = Global.System.IO.Ports.StopBits.One
-            End Select
+            sp.Parity = CType(CInt(objBasic.Parity), Global.System.IO.Ports.Parity)
+            sp.StopBits = CType(CInt(objBasic.StopBits), Global.System.IO.Ports.StopBits)
 
             Select Case mobjSettings.RTSControl
                 Case RTSControlFlows.handshake
                     sp.Handshake = Global.System.IO.Ports.Handshake.RequestToSend
-                Case RTSControlFlows.enable
-                    sp.Handshake = Global.System.IO.Ports.Handshake.None
-                    sp.RtsEnable = True
                 Case Else
                     sp.Handshake = Global.System.IO.Ports.Handshake.None
-                    sp.RtsEnable = False
+                    sp.RtsEnable = True
             End Select
         End Sub
 

@@ -1,41 +1,33 @@
 ' Stands in for OpenNETCF.IO.Serial.BasicPortSettings, DetailedPortSettings, HandshakeNone and the
 ' enums BaudRates, Parity, StopBits and RTSControlFlows (the serial port settings of OpenNETCF).
 ' Plain holders of the settings that Port hands to System.IO.Ports.SerialPort when it opens.
-' Only the members and values that cScanControlSerialPort1/2.vb set are here, with the few
-' neighbouring values a serial line needs (names written as the program writes them).
+' Only the members and values that cScanControlSerialPort1/2.vb set are here (names written as the
+' program writes them).
 
 Namespace OpenNETCF.IO.Serial
 
     Public Enum BaudRates
-        CBR_1200 = 1200
-        CBR_2400 = 2400
-        CBR_4800 = 4800
         CBR_9600 = 9600
-        CBR_19200 = 19200
-        CBR_38400 = 38400
-        CBR_57600 = 57600
-        CBR_115200 = 115200
-    End Enum
-
-    Public Enum Parity
-        none = 0
-        odd = 1
-        even = 2
-        mark = 3
-        space = 4
-    End Enum
-
-    Public Enum StopBits
-        one = 0
-        onePointFive = 1
-        two = 2
     End Enum
 
     ''' <summary>
-    ''' disable: RTS off; enable: RTS on; handshake: RTS/CTS flow control.
+    ''' Numbered as System.IO.Ports.Parity, which Port hands them to.
+    ''' </summary>
+    Public Enum Parity
+        none = 0
+    End Enum
+
+    ''' <summary>
+    ''' Numbered as System.IO.Ports.StopBits, which Port hands them to.
+    ''' </summary>
+    Public Enum StopBits
+        one = 1
+    End Enum
+
+    ''' <summary>
+    ''' enable: RTS on; handshake: RTS/CTS flow control.
     ''' </summary>
     Public Enum RTSControlFlows
-        disable = 0
         enable = 1
         handshake = 2
     End Enum

@@ -11,12 +11,8 @@ Namespace OpenNETCF.Win32
     ''' Kinds of registry value, with the same numbers as Microsoft.Win32.RegistryValueKind.
     ''' </summary>
     Public Enum RegistryValueKind
-        Unknown = 0
-        [String] = 1
-        ExpandString = 2
         Binary = 3
         DWord = 4
-        MultiString = 7
     End Enum
 
     Public NotInheritable Class Registry
