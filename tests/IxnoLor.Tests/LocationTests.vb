@@ -191,6 +191,46 @@ Public Class LocationTests
 
             Assert.Equal("", objDialogs.Text)
             Assert.Equal(1, TestSetup.CountRows("tblLocation WHERE fldItem = '00031019'"))
+
+            ' Copy Database To > Memory (Normal) brings it back to the program folder and logs off.
+            Assert.True(TestSetup.Control(Of MenuItem)(frmMenu, "MenuItem18").Enabled)
+            TestSetup.Control(Of MenuItem)(frmMenu, "MenuItem18").PerformClick()
+            Application.DoEvents()
+            Assert.True(File.Exists(RadSqlHelper.GetCurrentPath() & "\KiwiRF.sdf"))
+            Assert.False(File.Exists(RadSqlHelper.GetPermanentMemoryPath() & "\KiwiRF.sdf"))
+            Assert.Equal("No", New cSettings(RadSqlHelper.GetPermanentMemoryPath()).UsersChoiceForPersistentStorageForDatabase)
+            Assert.True(TestSetup.OpenForm(Of Logon)().Visible)
+            Assert.Equal("", objDialogs.Text)
+        End Using
+    End Sub
+
+    ' Utilities > Export Locations to File appends one ITM line per record to Location.txt and,
+    ' answered Yes, purges them; Utilities > Purge Locations empties tblLocation.
+    <Fact>
+    Public Sub ExportLocationsToFileAndPurgeLocations()
+        Using objDialogs As New cDialogs("Yes", "Yes")
+            Dim frmMenu As MainMenu = pvteLogOn(objDialogs)
+            Dim szFile As String = RadSqlHelper.GetCurrentPath() & "\Location.txt"
+            File.Delete(szFile)
+            Dim szError As String = ""
+            Dim datWhen As New Date(2026, 3, 4, 5, 6, 7)
+            Assert.True(New cLocation("", "A", "02", "3", "B", "32009", datWhen, "manager", "KIWI1").SaveRecord(BeginEnd.gcnn, szError))
+            Assert.True(New cLocation("", "A", "03", "4", "T", "00031026", datWhen, "manager", "KIWI1").SaveRecord(BeginEnd.gcnn, szError))
+            objDialogs.Messages.Clear()
+
+            TestSetup.Control(Of MenuItem)(frmMenu, "mnuUtilitiesExportLocationsToFile").PerformClick()
+
+            Dim szLines() As String = File.ReadAllLines(szFile)
+            Assert.Equal(2, szLines.Length)
+            Assert.Equal(String.Join("|", "ITM", "20260304050607", "".PadLeft(32), "A".PadLeft(32), "02".PadLeft(32), "3".PadLeft(32), "B".PadLeft(32), "00032009".PadLeft(32, "0"c), "KIWI1"), szLines(0))
+            Assert.Equal("Export Completed.  Do you want to purge locations.", objDialogs.Text)
+            Assert.Equal(0, TestSetup.CountRows("tblLocation"))
+
+            Assert.True(New cLocation("", "A", "02", "", "", "00032009", datWhen, "manager", "KIWI1").SaveRecord(BeginEnd.gcnn, szError))
+            TestSetup.Control(Of MenuItem)(frmMenu, "mnuUtilitiesPurgeLocations").PerformClick()
+
+            Assert.Equal(0, TestSetup.CountRows("tblLocation"))
+            Assert.Equal(2, File.ReadAllLines(szFile).Length)
         End Using
     End Sub
 
