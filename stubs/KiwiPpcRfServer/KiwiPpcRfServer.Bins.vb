@@ -36,11 +36,8 @@ Partial Public Class KiwiPpcRfServer
         szErrorMessage = ""
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
 
             For Each odtr As DataRow In cServerData.Data.Tables("Masterdata").Rows
                 ' A row that names a database belongs to that database only.
@@ -80,11 +77,8 @@ Partial Public Class KiwiPpcRfServer
         szErrorMessage = ""
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
             If szName.Length = 0 OrElse String.IsNullOrEmpty(szFile) Then
                 szErrorMessage = "The file has no name or no content."
                 Return False

@@ -86,15 +86,10 @@ Partial Public Class KiwiPpcRfServer
         szErrorMessage = ""
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
-            For Each odtr As DataRow In cServerData.Data.Tables("CCKMarkets").Rows
-                If String.Equals(CStr(odtr("Database")), CStr(odtrDatabase("Code")), StringComparison.OrdinalIgnoreCase) Then
-                    tbl.Rows.Add(CStr(odtr("Area")))
-                End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
+            For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "CCKMarkets")
+                tbl.Rows.Add(CStr(odtr("Area")))
             Next
         End SyncLock
 
@@ -131,11 +126,8 @@ Partial Public Class KiwiPpcRfServer
         Dim szSource As String = szParts(2).Trim()
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
             Dim szCode As String = CStr(odtrDatabase("Code"))
 
             If szMarket.Length > 0 Then

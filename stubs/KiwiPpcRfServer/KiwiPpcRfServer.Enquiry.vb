@@ -65,7 +65,7 @@ Partial Public Class KiwiPpcRfServer
                 pvteColumn(odtrPallet, "Position"), pvteColumn(odtrDetails, "DryMatter"), pvteColumn(odtrDetails, "CondIndr"), _
                 pvteColumn(odtrDetails, "StoreChar"), pvteColumn(odtrDetails, "LOPreload"), pvteColumn(odtrDetails, "LODelReq"), _
                 pvteColumn(odtrDetails, "OkUntilIso"), pvteColumn(odtrDetails, "CCPF"), pvteColumn(odtrDetails, "RepackStatus"), _
-                If(pvteEnquiryIsClient(szCode, "Garnevik"), "true", "false"), pvteColumn(odtrDetails, "LOPriority"), _
+                If(pvteIsClient(szCode, "Garnevik"), "true", "false"), pvteColumn(odtrDetails, "LOPriority"), _
                 pvteColumn(odtrDetails, "Maturity"), szLastRFUser, pvteColumn(odtrDetails, "LOReference"), _
                 pvteColumn(odtrDetails, "LOPreallocOrder"))
 
@@ -147,11 +147,8 @@ Partial Public Class KiwiPpcRfServer
     ' The Pallets row of a pallet of the database, or Nothing with the reason in szErrorMessage.
     ' A 20-character scan gives its last 8 characters; shorter numbers are padded with zeros to 8.
     Private Shared Function pvteEnquiryFindPallet(ByVal szDatabase As String, ByVal szPalletNumber As String, ByRef szErrorMessage As String) As DataRow
-        Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-        If odtrDatabase Is Nothing Then
-            szErrorMessage = pvteUnknownDatabase(szDatabase)
-            Return Nothing
-        End If
+        Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+        If odtrDatabase Is Nothing Then Return Nothing
         Dim szPallet As String = pvteText(szPalletNumber)
         If szPallet.Length = 20 Then szPallet = szPallet.Substring(12)
         If szPallet.Length > 0 AndAlso szPallet.Length < 8 AndAlso szPallet.All(AddressOf Char.IsDigit) Then szPallet = szPallet.PadLeft(8, "0"c)
@@ -177,15 +174,6 @@ Partial Public Class KiwiPpcRfServer
 
     Private Shared Function pvteEnquiryDate(ByVal objValue As Object) As String
         Return CDate(objValue).ToString("dd/MM/yyyy HH:mm", CultureInfo.InvariantCulture)
-    End Function
-
-    ' The database belongs to the client (DatabaseClients; any case).
-    Private Shared Function pvteEnquiryIsClient(ByVal szCode As String, ByVal szClient As String) As Boolean
-        For Each odtr As DataRow In cServerData.Data.Tables("DatabaseClients").Rows
-            If String.Equals(CStr(odtr("Database")), szCode, StringComparison.OrdinalIgnoreCase) AndAlso _
-               String.Equals(CStr(odtr("Client")), szClient, StringComparison.OrdinalIgnoreCase) Then Return True
-        Next
-        Return False
     End Function
 
 End Class

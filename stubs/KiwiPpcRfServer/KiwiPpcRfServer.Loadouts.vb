@@ -148,11 +148,8 @@ Partial Public Class KiwiPpcRfServer
         szErrormessage = ""
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrormessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrormessage)
+            If odtrDatabase Is Nothing Then Return False
             Dim szDatabaseCode As String = CStr(odtrDatabase("Code"))
             Dim szOrderNo As String = pvteText(szOrder)
             Dim szEnvelopeNo As String = pvteEnvelopeKey(szEnvelope)
@@ -237,11 +234,8 @@ Partial Public Class KiwiPpcRfServer
         szErrorMessage = ""
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
             Dim szDatabaseCode As String = CStr(odtrDatabase("Code"))
             Dim szOrderNo As String = pvteText(szOrder)
 
@@ -355,11 +349,8 @@ Partial Public Class KiwiPpcRfServer
 
     ' The Envelopes row of the database and envelope, or False with the reason.
     Private Shared Function pvteFindEnvelope(ByVal szDatabase As String, ByVal szEnvelope As String, ByRef odtrEnvelope As DataRow, ByRef szErrorMessage As String) As Boolean
-        Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-        If odtrDatabase Is Nothing Then
-            szErrorMessage = pvteUnknownDatabase(szDatabase)
-            Return False
-        End If
+        Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+        If odtrDatabase Is Nothing Then Return False
         Dim szEnvelopeNo As String = pvteEnvelopeKey(szEnvelope)
         For Each odtr As DataRow In cServerData.Data.Tables("Envelopes").Rows
             If pvteSame(odtr("Database"), odtrDatabase("Code")) AndAlso pvteSame(odtr("Envelope"), szEnvelopeNo) Then

@@ -22,11 +22,8 @@ Partial Public Class KiwiPpcRfServer
         szErrorMessage = ""
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
             Dim odtrPallet As DataRow = pvteFindPallet(odtrDatabase, szPalletNumber)
             If odtrPallet Is Nothing Then
                 szErrorMessage = "Pallet '" & pvteText(szPalletNumber) & "' is not known to the server."
@@ -115,11 +112,8 @@ Partial Public Class KiwiPpcRfServer
         Next
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
             Dim odtrPallet As DataRow = pvteFindPallet(odtrDatabase, szFields(0))
             If odtrPallet Is Nothing Then
                 szErrorMessage = "Pallet '" & szFields(0).Trim() & "' is not known to the server."
@@ -152,16 +146,6 @@ Partial Public Class KiwiPpcRfServer
 
         dstPlan.AcceptChanges()
         Return True
-    End Function
-
-    ' The rows of a table (with a Database column) that belong to the database.
-    Private Shared Function pvteDatabaseRows(ByVal odtrDatabase As DataRow, ByVal szTable As String) As List(Of DataRow)
-        Dim colRows As New List(Of DataRow)
-        If Not cServerData.Data.Tables.Contains(szTable) Then Return colRows
-        For Each odtr As DataRow In cServerData.Data.Tables(szTable).Rows
-            If String.Equals(CStr(odtr("Database")), CStr(odtrDatabase("Code")), StringComparison.OrdinalIgnoreCase) Then colRows.Add(odtr)
-        Next
-        Return colRows
     End Function
 
     ' The Pallets row of the database for an 8-digit pallet or a 20-character label, or Nothing.

@@ -38,11 +38,8 @@ Partial Public Class KiwiPpcRfServer
         szErrorMessage = ""
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
 
             Dim odtrUser As DataRow = pvteFindUser(szUser)
             If odtrUser Is Nothing OrElse Not String.Equals(CStr(odtrUser("Password")), If(szPassword, ""), StringComparison.Ordinal) Then
@@ -69,19 +66,10 @@ Partial Public Class KiwiPpcRfServer
         szErrorMessage = ""
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
 
-            For Each odtr As DataRow In cServerData.Data.Tables("DatabaseClients").Rows
-                If String.Equals(CStr(odtr("Database")), CStr(odtrDatabase("Code")), StringComparison.OrdinalIgnoreCase) AndAlso _
-                   String.Equals(CStr(odtr("Client")), pvteText(szClient), StringComparison.OrdinalIgnoreCase) Then
-                    bIsClient = True
-                    Exit For
-                End If
-            Next
+            bIsClient = pvteIsClient(CStr(odtrDatabase("Code")), pvteText(szClient))
         End SyncLock
 
         Return True
@@ -105,18 +93,13 @@ Partial Public Class KiwiPpcRfServer
         szErrorMessage = ""
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
 
-            For Each odtr As DataRow In cServerData.Data.Tables("Rows").Rows
-                If String.Equals(CStr(odtr("Database")), CStr(odtrDatabase("Code")), StringComparison.OrdinalIgnoreCase) Then
-                    tbl.Rows.Add(CStr(odtr("Room")) & CStr(odtr("Row")), CInt(odtr("UseLevel")), _
-                        CStr(odtr("LevelTop")), CStr(odtr("LevelMiddle")), CStr(odtr("LevelBottom")), _
-                        CInt(odtr("UsePosition")), CInt(odtr("MaxPosition")))
-                End If
+            For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "Rows")
+                tbl.Rows.Add(CStr(odtr("Room")) & CStr(odtr("Row")), CInt(odtr("UseLevel")), _
+                    CStr(odtr("LevelTop")), CStr(odtr("LevelMiddle")), CStr(odtr("LevelBottom")), _
+                    CInt(odtr("UsePosition")), CInt(odtr("MaxPosition")))
             Next
         End SyncLock
 

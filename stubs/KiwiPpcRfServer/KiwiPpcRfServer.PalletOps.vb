@@ -369,10 +369,7 @@ Partial Public Class KiwiPpcRfServer
 
     ' As pvteOpsFindPallet, with the message for an unknown database or pallet.
     Private Shared Function pvteOpsPallet(ByVal szDatabase As String, ByVal szPallet As String, ByRef szErrorMessage As String) As DataRow
-        If pvteFindDatabase(szDatabase) Is Nothing Then
-            szErrorMessage = pvteUnknownDatabase(szDatabase)
-            Return Nothing
-        End If
+        If pvteDatabase(szDatabase, szErrorMessage) Is Nothing Then Return Nothing
         Dim odtrPallet As DataRow = pvteOpsFindPallet(szDatabase, szPallet)
         If odtrPallet Is Nothing Then szErrorMessage = "Pallet " & pvteOpsPalletNumber(szPallet) & " was not found."
         Return odtrPallet
@@ -380,10 +377,7 @@ Partial Public Class KiwiPpcRfServer
 
     ' The TransferRefs row of "<ref>,<type>[,...]" in the database, or Nothing with the message.
     Private Shared Function pvteOpsFindTransferRef(ByVal szDatabase As String, ByVal szTransferRefData As String, ByRef szErrorMessage As String) As DataRow
-        If pvteFindDatabase(szDatabase) Is Nothing Then
-            szErrorMessage = pvteUnknownDatabase(szDatabase)
-            Return Nothing
-        End If
+        If pvteDatabase(szDatabase, szErrorMessage) Is Nothing Then Return Nothing
         Dim szFields() As String = pvteText(szTransferRefData).Split(","c)
         Dim szRef As String = szFields(0).Trim()
         Dim szType As String = If(szFields.Length > 1, szFields(1).Trim(), "")

@@ -19,12 +19,9 @@ Partial Public Class KiwiPpcRfServer
         szRooms = ""
         szErrorMessage = ""
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
-            For Each odtr As DataRow In pvteRackRows(odtrDatabase)
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
+            For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "Rows")
                 If Not colRooms.Contains(CStr(odtr("Room"))) Then colRooms.Add(CStr(odtr("Room")))
             Next
         End SyncLock
@@ -45,12 +42,9 @@ Partial Public Class KiwiPpcRfServer
         szRooms = ""
         szErrorMessage = ""
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
-            For Each odtrRow As DataRow In pvteRackRows(odtrDatabase)
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
+            For Each odtrRow As DataRow In pvteDatabaseRows(odtrDatabase, "Rows")
                 If Not String.Equals(CStr(odtrRow("Room")), szRoom, StringComparison.OrdinalIgnoreCase) Then Continue For
                 Dim szRowKey As String = CStr(odtrRow("Room")) & CStr(odtrRow("Row"))
                 Dim colOrders As New List(Of String)
@@ -93,13 +87,10 @@ Partial Public Class KiwiPpcRfServer
         szRooms = ""
         szErrorMessage = ""
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
             Dim odtrFound As DataRow = Nothing
-            For Each odtrRow As DataRow In pvteRackRows(odtrDatabase)
+            For Each odtrRow As DataRow In pvteDatabaseRows(odtrDatabase, "Rows")
                 If String.Equals(CStr(odtrRow("Room")) & CStr(odtrRow("Row")), szRowKey, StringComparison.OrdinalIgnoreCase) Then
                     odtrFound = odtrRow
                     Exit For
@@ -129,21 +120,11 @@ Partial Public Class KiwiPpcRfServer
         Return szKind & "|" & szKey & "|" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) & "|"
     End Function
 
-    ' The Rows (rack rows) of the database, in the order of the data.
-    Private Shared Function pvteRackRows(ByVal odtrDatabase As DataRow) As List(Of DataRow)
-        Dim colRows As New List(Of DataRow)
-        For Each odtr As DataRow In cServerData.Data.Tables("Rows").Rows
-            If String.Equals(CStr(odtr("Database")), CStr(odtrDatabase("Code")), StringComparison.OrdinalIgnoreCase) Then colRows.Add(odtr)
-        Next
-        Return colRows
-    End Function
-
     ' The Pallets of the database that are in that rack row.
     Private Shared Function pvtePalletsInRow(ByVal odtrDatabase As DataRow, ByVal odtrRow As DataRow) As List(Of DataRow)
         Dim colPallets As New List(Of DataRow)
-        For Each odtr As DataRow In cServerData.Data.Tables("Pallets").Rows
-            If String.Equals(CStr(odtr("Database")), CStr(odtrDatabase("Code")), StringComparison.OrdinalIgnoreCase) AndAlso _
-               String.Equals(CStr(odtr("Room")), CStr(odtrRow("Room")), StringComparison.OrdinalIgnoreCase) AndAlso _
+        For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "Pallets")
+            If String.Equals(CStr(odtr("Room")), CStr(odtrRow("Room")), StringComparison.OrdinalIgnoreCase) AndAlso _
                String.Equals(CStr(odtr("Row")), CStr(odtrRow("Row")), StringComparison.OrdinalIgnoreCase) Then
                 colPallets.Add(odtr)
             End If
@@ -153,9 +134,8 @@ Partial Public Class KiwiPpcRfServer
 
     ' The order the pallet is allocated to (RFIDPalletOrders), or "".
     Private Shared Function pvteOrderOf(ByVal odtrDatabase As DataRow, ByVal szPallet As String) As String
-        For Each odtr As DataRow In cServerData.Data.Tables("RFIDPalletOrders").Rows
-            If CStr(odtr("Pallet")) = szPallet AndAlso _
-               String.Equals(CStr(odtr("Database")), CStr(odtrDatabase("Code")), StringComparison.OrdinalIgnoreCase) Then
+        For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "RFIDPalletOrders")
+            If CStr(odtr("Pallet")) = szPallet Then
                 Return CStr(odtr("OrderNo")).Replace(",", "").Replace("|", "")
             End If
         Next

@@ -96,14 +96,10 @@ Partial Public Class KiwiPpcRfServer
         szErrorMessage = ""
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
-            For Each odtr As DataRow In cServerData.Data.Tables("TemperatureRooms").Rows
-                If String.Equals(CStr(odtr("Database")), CStr(odtrDatabase("Code")), StringComparison.OrdinalIgnoreCase) AndAlso _
-                   (pvteText(szCSRoom).Length = 0 OrElse String.Equals(CStr(odtr("Room")), pvteText(szCSRoom), StringComparison.OrdinalIgnoreCase)) Then
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
+            For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "TemperatureRooms")
+                If pvteText(szCSRoom).Length = 0 OrElse String.Equals(CStr(odtr("Room")), pvteText(szCSRoom), StringComparison.OrdinalIgnoreCase) Then
                     tbl.Rows.Add(CStr(odtr("Room")))
                 End If
             Next
@@ -143,11 +139,8 @@ Partial Public Class KiwiPpcRfServer
         Next
 
         SyncLock cServerData.SyncRoot
-            Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-            If odtrDatabase Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+            If odtrDatabase Is Nothing Then Return False
             Dim szCode As String = CStr(odtrDatabase("Code"))
             Dim szRoom As String = szHeader(0).Trim()
             Dim bKnown As Boolean = False
@@ -285,10 +278,7 @@ Partial Public Class KiwiPpcRfServer
         End If
 
         SyncLock cServerData.SyncRoot
-            If pvteFindDatabase(szDatabase) Is Nothing Then
-                szErrorMessage = pvteUnknownDatabase(szDatabase)
-                Return False
-            End If
+            If pvteDatabase(szDatabase, szErrorMessage) Is Nothing Then Return False
             For Each odtr As DataRow In dst.Tables("StartPallets").Rows
                 Dim odtrPreCooler As DataRow = pvteFindPreCooler(pvteValue(odtr("PreCooler")), szErrorMessage)
                 If odtrPreCooler Is Nothing Then Return False
@@ -391,15 +381,12 @@ Partial Public Class KiwiPpcRfServer
 
     ' The Pallets row of a pallet number (leading zeros may be missing) in the database.
     Private Shared Function pvteFindTemperaturePallet(ByVal szDatabase As String, ByVal szPallet As String, ByRef odtrPallet As DataRow, ByRef szErrorMessage As String) As Boolean
-        Dim odtrDatabase As DataRow = pvteFindDatabase(szDatabase)
-        If odtrDatabase Is Nothing Then
-            szErrorMessage = pvteUnknownDatabase(szDatabase)
-            Return False
-        End If
+        Dim odtrDatabase As DataRow = pvteDatabase(szDatabase, szErrorMessage)
+        If odtrDatabase Is Nothing Then Return False
         Dim szKey As String = pvteText(szPallet)
         If szKey.Length < 8 AndAlso szKey.Length > 0 AndAlso szKey.All(AddressOf Char.IsDigit) Then szKey = szKey.PadLeft(8, "0"c)
-        For Each odtr As DataRow In cServerData.Data.Tables("Pallets").Rows
-            If String.Equals(CStr(odtr("Database")), CStr(odtrDatabase("Code")), StringComparison.OrdinalIgnoreCase) AndAlso CStr(odtr("Pallet")) = szKey Then
+        For Each odtr As DataRow In pvteDatabaseRows(odtrDatabase, "Pallets")
+            If CStr(odtr("Pallet")) = szKey Then
                 odtrPallet = odtr
                 Return True
             End If

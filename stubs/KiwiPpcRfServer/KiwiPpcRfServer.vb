@@ -21,17 +21,6 @@ Partial Public Class KiwiPpcRfServer
         Return szValue.Trim()
     End Function
 
-    ' The Databases row of a database Code, or Nothing.
-    Private Shared Function pvteFindDatabase(ByVal szDatabase As String) As DataRow
-        Dim szCode As String = pvteText(szDatabase)
-        For Each odtr As DataRow In cServerData.Data.Tables("Databases").Rows
-            If String.Equals(CStr(odtr("Code")), szCode, StringComparison.OrdinalIgnoreCase) Then
-                Return odtr
-            End If
-        Next
-        Return Nothing
-    End Function
-
     ' The Users row of a user name (names are matched without regard to case), or Nothing.
     Private Shared Function pvteFindUser(ByVal szUser As String) As DataRow
         Dim szName As String = pvteText(szUser)
@@ -43,8 +32,33 @@ Partial Public Class KiwiPpcRfServer
         Return Nothing
     End Function
 
-    Private Shared Function pvteUnknownDatabase(ByVal szDatabase As String) As String
-        Return "Database '" & pvteText(szDatabase) & "' is not known to the server."
+    ' The rows of a table (with a Database column) that belong to the database.
+    Private Shared Function pvteDatabaseRows(ByVal odtrDatabase As DataRow, ByVal szTable As String) As List(Of DataRow)
+        Dim colRows As New List(Of DataRow)
+        If Not cServerData.Data.Tables.Contains(szTable) Then Return colRows
+        For Each odtr As DataRow In cServerData.Data.Tables(szTable).Rows
+            If String.Equals(CStr(odtr("Database")), CStr(odtrDatabase("Code")), StringComparison.OrdinalIgnoreCase) Then colRows.Add(odtr)
+        Next
+        Return colRows
+    End Function
+
+    ' The database belongs to the client (DatabaseClients; any case).
+    Private Shared Function pvteIsClient(ByVal szCode As String, ByVal szClient As String) As Boolean
+        For Each odtr As DataRow In cServerData.Data.Tables("DatabaseClients").Rows
+            If String.Equals(CStr(odtr("Database")), szCode, StringComparison.OrdinalIgnoreCase) AndAlso _
+               String.Equals(CStr(odtr("Client")), szClient, StringComparison.OrdinalIgnoreCase) Then Return True
+        Next
+        Return False
+    End Function
+
+    ' The Databases row of a database Code, or Nothing with the message for an unknown database.
+    Private Shared Function pvteDatabase(ByVal szDatabase As String, ByRef szErrorMessage As String) As DataRow
+        Dim szCode As String = pvteText(szDatabase)
+        For Each odtr As DataRow In cServerData.Data.Tables("Databases").Rows
+            If String.Equals(CStr(odtr("Code")), szCode, StringComparison.OrdinalIgnoreCase) Then Return odtr
+        Next
+        szErrorMessage = "Database '" & szCode & "' is not known to the server."
+        Return Nothing
     End Function
 
     ' A column of a row as text; "" for no row, no such column or a null. Shared by the job groups.
