@@ -50,6 +50,21 @@ Public Class BinTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>
+    ''' On a bin receipts form's View tab: two dockets are listed and the second, chosen, shows its
+    ''' own bin first; then Process Dockets sends both.
+    ''' </summary>
+    Private Shared Sub pvteViewAndProcessTwoDockets(ByVal frm As Form, ByVal szSecondDocketBin As String)
+        Assert.Equal(2, TestSetup.Control(Of ComboBox)(frm, "cmbBinListDockets").Items.Count)
+        TestSetup.Control(Of ComboBox)(frm, "cmbBinListDockets").SelectedIndex = 1
+        Assert.Equal(szSecondDocketBin, CType(TestSetup.Control(Of DataGrid)(frm, "grdBinList").DataSource, System.Data.DataTable).Rows(0)("fldBinNumber"))
+        TestSetup.Control(Of Button)(frm, "btnBinListProcessDockets").PerformClick()
+        Application.DoEvents()
+        TestSetup.Control(Of Button)(frm, "btnConvertToFile").PerformClick()
+        Application.DoEvents()
+        Assert.Equal("2 Dockets successfully processed.", TestSetup.Control(Of Label)(frm, "lblProcessDockets").Text)
+    End Sub
+
     <Fact>
     Public Sub YardBinReceiptsTwoDocketsAreSentOneFileEachAndPurged()
         Using objDialogs As New cDialogs("Yes", "No")
@@ -76,15 +91,7 @@ Public Class BinTests
             ' View, then Process: one file per docket, then the local dockets are gone.
             TestSetup.Control(Of Button)(frm, "btnBinList").PerformClick()
             Application.DoEvents()
-            Assert.Equal(2, TestSetup.Control(Of ComboBox)(frm, "cmbBinListDockets").Items.Count)
-            ' The second docket chosen shows its own bin.
-            TestSetup.Control(Of ComboBox)(frm, "cmbBinListDockets").SelectedIndex = 1
-            Assert.Equal("0077000003", CType(TestSetup.Control(Of DataGrid)(frm, "grdBinList").DataSource, System.Data.DataTable).Rows(0)("fldBinNumber"))
-            TestSetup.Control(Of Button)(frm, "btnBinListProcessDockets").PerformClick()
-            Application.DoEvents()
-            TestSetup.Control(Of Button)(frm, "btnConvertToFile").PerformClick()
-            Application.DoEvents()
-            Assert.Equal("2 Dockets successfully processed.", TestSetup.Control(Of Label)(frm, "lblProcessDockets").Text)
+            pvteViewAndProcessTwoDockets(frm, "0077000003")
             Assert.Equal(0, TestSetup.CountRows("tblGarnevikBinReceipts"))
             Assert.Equal("KIWI2", BeginEnd.gszDatabaseConnection)
             Dim szFiles() As String = pvteUploadedFiles()
@@ -120,15 +127,7 @@ Public Class BinTests
 
             TestSetup.Control(Of TabControl)(frm, "TabControl1").SelectedIndex = 1
             Application.DoEvents()
-            Assert.Equal(2, TestSetup.Control(Of ComboBox)(frm, "cmbBinListDockets").Items.Count)
-            ' The second docket chosen shows its own bin.
-            TestSetup.Control(Of ComboBox)(frm, "cmbBinListDockets").SelectedIndex = 1
-            Assert.Equal("0042145220", CType(TestSetup.Control(Of DataGrid)(frm, "grdBinList").DataSource, System.Data.DataTable).Rows(0)("fldBinNumber"))
-            TestSetup.Control(Of Button)(frm, "btnBinListProcessDockets").PerformClick()
-            Application.DoEvents()
-            TestSetup.Control(Of Button)(frm, "btnConvertToFile").PerformClick()
-            Application.DoEvents()
-            Assert.Equal("2 Dockets successfully processed.", TestSetup.Control(Of Label)(frm, "lblProcessDockets").Text)
+            pvteViewAndProcessTwoDockets(frm, "0042145220")
             Assert.Equal(0, TestSetup.CountRows("tblNSSDocket") + TestSetup.CountRows("tblNSSBin"))
             Assert.Equal(nFiles + 2, pvteUploadedFiles().Length)
             Assert.Equal("KIWI2", BeginEnd.gszDatabaseConnection)
