@@ -14,6 +14,7 @@ Partial Public Class About
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
+        Me.KeyPreview = True
 
     End Sub
 
