@@ -99,16 +99,15 @@ Public Class ApplicationSettings
         ' giving one page; Next and Back are then removed since there is nothing to switch
         ' between.
         For Each ctlControl As Control In TabControl1.TabPages(0).Controls
-            TabControl1.TabPages(0).Controls.Remove(ctlControl)
             myCollection.Add(ctlControl)
         Next ctlControl
         For Each ctlControl As Control In TabControl1.TabPages(1).Controls
-            TabControl1.TabPages(1).Controls.Remove(ctlControl)
             myCollection.Add(ctlControl)
         Next ctlControl
 
         Me.Controls.Remove(TabControl1)
         For Each ctlControl As Control In myCollection
+            ctlControl.Parent.Controls.Remove(ctlControl)
             Me.Controls.Add(ctlControl)
         Next ctlControl
 
@@ -527,6 +526,7 @@ Public Class ApplicationSettings
             .IgnoreDatabase = IgnoreDatabase
             If Not .SaveSettings(RadSqlHelper.GetPermanentMemoryPath()) Then
                 szErrorMessage = "Unable to save settings"
+                Return False
             End If
         End With
         Return True
@@ -534,6 +534,10 @@ Public Class ApplicationSettings
     Private Function pvteFormIsValid(ByRef szErrormessage As String) As Boolean
         If (txtWebservice.Text.Length <= 0) Then
             szErrormessage = "Webservice is required."
+            Return False
+        End If
+        If Not IsNumeric(txtWebserviceTimeOut.Text) Then
+            szErrormessage = "Webservice timeout must be numeric."
             Return False
         End If
         If cmbScanner1.SelectedIndex <= -1 Then
