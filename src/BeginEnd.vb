@@ -258,14 +258,15 @@ Module BeginEnd
       Dim tmr As System.Threading.Timer
       Dim tcb As New TimerCallback(AddressOf PerformRfSend)
       ' The first callback comes after 1 s, then every ConnectionTimerInterval seconds (30 gives
-      ' 30000 ms). Callbacks run on pool threads and are not serialized, so a send longer than the
-      ' interval can overlap the next one.
+      ' 30000 ms). Callbacks run on pool threads, and a tick that arrives while a send is still
+      ' running is skipped.
       tmr = New System.Threading.Timer(tcb, gobjTimer, 1000, gobjSetting.ConnectionTimerInterval * 1000)
       gobjTimer.mtmr = tmr
     End If
   End Sub
 
   Public Sub SetupAutoMessageTimer()
+    UnSetupAutoMessageTimer()
     gobjAutoMessageTimer = New RadTimer()
     Dim tmr As System.Threading.Timer
     Dim tcb As New TimerCallback(AddressOf PerformUserMessageCheck)
@@ -327,7 +328,9 @@ Module BeginEnd
     End If
   End Sub
 
+  Private objRfSendLock As New Object
   Public Sub PerformRfSend(ByVal state As Object)
+    If Not Monitor.TryEnter(objRfSendLock) Then Return
     Try
       Dim szerror As String
 
@@ -361,6 +364,8 @@ Module BeginEnd
       End If
     Catch ex As Exception
       MsgBox("PerformRfSend :" & ex.Message & ", gcnn.state :" & gcnn.State.ToString, MsgBoxStyle.OkOnly, Nothing)
+    Finally
+      Monitor.Exit(objRfSendLock)
     End Try
   End Sub
 
@@ -592,27 +597,33 @@ Module BeginEnd
       If bResult = True Then
         ' Both shapes fill a 75 x 75 area, and the label is centred on 37.5, 37.5. The error sound
         ' plays only for Stop.
-        grph.FillEllipse(New SolidBrush(Color.Green), New Rectangle(0, 0, 75, 75))
+        Using brGreen As New SolidBrush(Color.Green)
+          grph.FillEllipse(brGreen, New Rectangle(0, 0, 75, 75))
+        End Using
         szStatus = "Ok"
       Else
         P = New Point() {New Point(25, 0), New Point(50, 0), New Point(75, 25), New Point(75, 50), New Point(50, 75), New Point(25, 75), New Point(0, 50), New Point(0, 25)}
-        grph.FillPolygon(New SolidBrush(Color.Red), P)
+        Using brRed As New SolidBrush(Color.Red)
+          grph.FillPolygon(brRed, P)
+        End Using
         szStatus = "Stop"
         RadSqlHelper.PlayErrorSound()
       End If
-      Dim sizeTitle As SizeF = grph.MeasureString(szStatus, New Font(FontFamily.GenericSansSerif, 15, FontStyle.Bold))
-      Dim sizeTitle2 As Size = sizeTitle.ToSize()
-      grph.DrawString(szStatus, New Font(FontFamily.GenericSansSerif, 15, FontStyle.Bold), New SolidBrush(Color.White), 37.5 - sizeTitle2.Width / 2, 37.5 - sizeTitle2.Height / 2)
+      Using fntStatus As New Font(FontFamily.GenericSansSerif, 15, FontStyle.Bold), brWhite As New SolidBrush(Color.White)
+        Dim sizeTitle As SizeF = grph.MeasureString(szStatus, fntStatus)
+        Dim sizeTitle2 As Size = sizeTitle.ToSize()
+        grph.DrawString(szStatus, fntStatus, brWhite, 37.5 - sizeTitle2.Width / 2, 37.5 - sizeTitle2.Height / 2)
+      End Using
     Catch ex As Exception
       cErrorHandler.ApplicationErrorHandler("LoadoutValidation", "pvteDrawTrafficLight", ex.Message, True)
     End Try
   End Sub
 
   Public Function SendMessage(ByVal szIPAddress As String, ByVal nPort As Integer, ByVal szMessage As String, ByRef szErrorMessage As String) As Boolean
-    Dim udpClient As New UdpClient
     ' Parsing happens outside the Try, so an invalid address throws to the caller instead of
     ' returning False.
     Dim remoteIPAddress As IPAddress = IPAddress.Parse(szIPAddress)
+    Dim udpClient As New UdpClient
     Try
       ' Sends a message to the host to which you have connected.
       Dim sendBytes As [Byte]() = System.Text.Encoding.ASCII.GetBytes(szMessage)
