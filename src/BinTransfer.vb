@@ -63,6 +63,8 @@ Public Class BinTransfer
         Dim szErrorMessage As String
         Try
             mcolBins = New Collection
+            mbMissingMasterData = False
+            mtmrUserTimeout = tmr
             ' The bin type must be set first. Every table choice below, FLD to tblBinTransfer and
             ' anything else to tblNssBinTransfer, depends on it.
             mszBinType = szBinType      'Do this here so the Transfer Type is known
@@ -82,15 +84,17 @@ Public Class BinTransfer
             mdstMasterdata = New DataSet
             Cursor.Current = Cursors.WaitCursor
             If gobjRFConnection.IsConnected Then                                ' WE HAVE A CONNECTION SO DOWNLOAD MASTERDATA
-                ' The site table is emptied before downloading because pvteSaveBinSitesDataToSQLCE
+                ' The site table is emptied before the downloaded sites are saved because pvteSaveBinSitesDataToSQLCE
                 ' only inserts. Without this purge every online open would add the sites again.
-                If Not pvtePurgeBinSitesOrBinPackhouses(szErrorMessage) Then       ' We need to clear out the Sites as these could change and field officers add sites if they want
-                    cErrorHandler.ApplicationErrorHandler("BinTransfer", "pvtePurgeBinSites", szErrorMessage, True)
-                    Exit Sub
-                End If
                 If gwebKiwi.GetMasterdata(gszUserName, gszDatabaseConnection, mdstMasterdata, mnTransferType, szErrorMessage) Then
+                    If Not pvtePurgeBinSitesOrBinPackhouses(szErrorMessage) Then       ' We need to clear out the Sites as these could change and field officers add sites if they want
+                        cErrorHandler.ApplicationErrorHandler("BinTransfer", "pvtePurgeBinSites", szErrorMessage, True)
+                        pvteUnSetupScanner()
+                        Exit Sub
+                    End If
                     If Not pvteSaveBinSitesDataToSQLCE(mdstMasterdata, gcnn, szErrorMessage) Then        ' Do we have to update the masterdata in the SQL
                         cErrorHandler.ApplicationErrorHandler("BinTransfer", "pvteSaveBinSitesDataToSQLCE", szErrorMessage, True)
+                        pvteUnSetupScanner()
                         Exit Sub
                     End If
                 Else
@@ -104,6 +108,7 @@ Public Class BinTransfer
                 If pvteDoWeHaveMasterdata(szErrorMessage) Then
                     If Not pvteGetMasterdataFromSQLCE(mdstMasterdata, gcnn, szErrorMessage) Then
                         cErrorHandler.ApplicationErrorHandler("BinTransfer", "pvteGetMasterdataFromSQLCE", szErrorMessage, True)
+                        pvteUnSetupScanner()
                         Exit Sub
                     End If
                 Else
@@ -133,7 +138,6 @@ Public Class BinTransfer
 
             ' The user timeout is paused while this form is open. CloseForm turns it back on only
             ' when the UserTimeout setting is set.
-            mtmrUserTimeout = tmr
             mtmrUserTimeout.Enabled = False
             ' This runs after the combos are bound, because it selects the stored From and To
             ' sites by walking their items.
@@ -334,7 +338,7 @@ Public Class BinTransfer
                     szTableName = "tblBinPackhouses"
             End Select
             dtBin = New DataTable
-            dtBin.TableName = szTableName
+            dtBin.TableName = Mid(szTableName, 4)
             cmd = cnn.CreateCommand
             cmd.CommandText = "SELECT * FROM " & szTableName
             da.SelectCommand = cmd
@@ -869,12 +873,14 @@ Public Class BinTransfer
             End If
         Catch sqlExcept As SqlCeException
             RadSqlHelper.GetSqlError(sqlExcept, szErrorMessage)
+            cErrorHandler.ApplicationErrorHandler("BinTransfer", "btnNew_Click", szErrorMessage, True)
         Catch ex As Exception
             szErrorMessage = ex.Message
+            cErrorHandler.ApplicationErrorHandler("BinTransfer", "btnNew_Click", szErrorMessage, True)
         Finally
             cmdAddBins.Dispose()
             cmdAddBins = Nothing
-            If Not (drAddBins Is Nothing) And Not drAddBins.IsClosed Then
+            If Not (drAddBins Is Nothing) AndAlso Not drAddBins.IsClosed Then
                 drAddBins.Close()
                 drAddBins.Dispose()
             End If
@@ -1049,11 +1055,12 @@ Public Class BinTransfer
         Else
             ' pvteConvertBatchedDataToFile builds the file, uploads it, purges the local bins and
             ' resets the screen. On failure the docket is kept for another try.
+            Dim szDocketNumber As String = txtDocketNumber.Text
             If Not pvteConvertBatchedDataToFile(szErrorMessage) Then
                 cErrorHandler.ApplicationErrorHandler("BinTransfer", "pvteConvertBatchedDataToFile", szErrorMessage, True)
                 Exit Sub
             Else
-                szMess = "Docket: " & txtDocketNumber.Text & " sent to Kiwi Plus." & Chr(13) & "Do you wish to do another Bin transfer?"
+                szMess = "Docket: " & szDocketNumber & " sent to Kiwi Plus." & Chr(13) & "Do you wish to do another Bin transfer?"
                 If MsgBox(szMess, MsgBoxStyle.YesNo, "Bin Transfer") = MsgBoxResult.No Then
                     CloseForm()
                 Else
