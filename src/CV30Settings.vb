@@ -248,9 +248,9 @@ Public Class CV30Settings
             ' Only one set is saved as active. Custom mode stores NONE for the main mode and
             ' SaveOn. Otherwise the custom pallet and bin pairs are stored as NONE.
             If Me.CustomMode = True Then
-                ' These writes go through the combo-backed setters. The value saved is
-                ' whatever item the combo holds after the search. A value not among its items
-                ' leaves the current selection in place.
+                ' These writes go through the combo-backed setters. A value not among its items
+                ' leaves the current selection in place, so the record below is given NONE
+                ' directly for the inactive set.
                 Me.LocationMode = cLocationSettings.eLocationMode.SCAN_MODE_NONE
                 Me.SaveOnField = cLocationSettings.eSaveOn.eTI_NONE
 
@@ -298,17 +298,17 @@ Public Class CV30Settings
                 .VisibleHeight = Me.VisibleHeight
 
 
-                .LocationMode = Me.LocationMode
-                .SaveOnField = Me.SaveOnField
+                .LocationMode = CType(IIf(Me.CustomMode, cLocationSettings.eLocationMode.SCAN_MODE_NONE, Me.LocationMode), cLocationSettings.eLocationMode)
+                .SaveOnField = CType(IIf(Me.CustomMode, cLocationSettings.eSaveOn.eTI_NONE, Me.SaveOnField), cLocationSettings.eSaveOn)
                 .UsingConfirmation = Me.UsingConfirmation
                 .UseCheckDigit = Me.UseCheckDigit
                 .CustomMode = Me.CustomMode
                 .CascadeLocationClearing = Me.CascadeLocationClearing
 
-                .CustomPalletMode = Me.CustomPalletMode
-                .CustomPalletSaveOn = Me.CustomPalletSaveOn
-                .CustomBinMode = Me.CustomBinMode
-                .CustomBinSaveOn = Me.CustomBinSaveOn
+                .CustomPalletMode = CType(IIf(Me.CustomMode, Me.CustomPalletMode, cLocationSettings.eLocationMode.SCAN_MODE_NONE), cLocationSettings.eLocationMode)
+                .CustomPalletSaveOn = CType(IIf(Me.CustomMode, Me.CustomPalletSaveOn, cLocationSettings.eSaveOn.eTI_NONE), cLocationSettings.eSaveOn)
+                .CustomBinMode = CType(IIf(Me.CustomMode, Me.CustomBinMode, cLocationSettings.eLocationMode.SCAN_MODE_NONE), cLocationSettings.eLocationMode)
+                .CustomBinSaveOn = CType(IIf(Me.CustomMode, Me.CustomBinSaveOn, cLocationSettings.eSaveOn.eTI_NONE), cLocationSettings.eSaveOn)
 
                 .SaveBarcode = Me.SaveBarcode
 
