@@ -111,6 +111,7 @@ Public Class ChangePalletPackType
                                     "UpdateUi", _
                                     szErrorMessage, _
                                     True)
+            Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             Exit Sub
 
         End If
@@ -231,6 +232,12 @@ Public Class ChangePalletPackType
             End If
 
         End If
+    End Sub
+
+    Private Sub txtPallet_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPallet.TextChanged
+        ' A different pallet number needs its own lookup before a change can be saved.
+        btnSavePallet.Enabled = False
+        lst.Items.Clear()
     End Sub
 
     Private Sub btnSavePallet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSavePallet.Click
