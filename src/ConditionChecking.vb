@@ -126,8 +126,8 @@ Public Class ConditionChecking
 					End If
 			End Select
 
-			' objText is assigned only on tabs 0 and 3, so this setter must only run while one of
-			' those tabs is selected.
+			' objText is assigned only on tabs 0 and 3. On any other tab the value is not written.
+			If objText Is Nothing Then Exit Property
 			objText.Text = szPalletNumber
 			objText.Focus()
 			objText.SelectAll()
@@ -536,8 +536,8 @@ Public Class ConditionChecking
                 szSource = "Donor"
                 If Not GetConditionCheckPallet(szSource, szErrorMessage, True) Then
                     cErrorHandler.ApplicationErrorHandler(szErrorMessage, True)
-                    txtSourcePallet.Focus()
-                    txtSourcePallet.SelectAll()
+                    txtDonorPallet.Focus()
+                    txtDonorPallet.SelectAll()
                 End If
                 ' Enable btnConfirm if mdatDonorGrowerLines.Rows.Count > 0
                 If mdatDonorGrowerLines.Rows.Count > 0 Then
@@ -1474,8 +1474,11 @@ Public Class ConditionChecking
 		End If
 
 		' Draw the current item text
+		Dim drawBrush As New SolidBrush(Color.Black)
 		e.Graphics.DrawString(lst.Items(e.Index).ToString(), _
-		drawFont, New SolidBrush(Color.Black), e.Bounds.X + 2, e.Bounds.Y)
+		drawFont, drawBrush, e.Bounds.X + 2, e.Bounds.Y)
+		drawBrush.Dispose()
+		If drawFont IsNot Me.Font Then drawFont.Dispose()
 	End Sub
 
 	Private Sub ConditionChecking_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
