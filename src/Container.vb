@@ -134,10 +134,13 @@ Public Class Container
                 '//Master GetMasterdata went well, now store the data.
                 If mdstMasterdata.Tables.Count = 0 Then
                     szErrorMessage = "No Container Trucks returned from Kiwi Plus."
+                    cErrorHandler.ApplicationErrorHandler("Container", "GetMasterdata", szErrorMessage, True)
+                    Me.CloseForm()
                     Exit Sub
                 End If
                 If SaveMasterDataToSQLCE(mdstMasterdata.Tables(0), gcnn, szErrorMessage) = False Then
                     cErrorHandler.ApplicationErrorHandler("BinReceipts", "pvteSaveMasterDataToSQLCE", szErrorMessage, True)
+                    Me.CloseForm()
                     Exit Sub
                 End If
             Else
@@ -237,6 +240,7 @@ Public Class Container
                 mycmd.ExecuteNonQuery()
 
                 For Each rw In dat.Rows
+                    mycmd.Dispose()
                     mycmd = cnn.CreateCommand
                     mycmd.CommandText = "INSERT INTO tblContainerTruck(fldTruckCo,fldCompanyNumber," & _
                                         "fldDescription) " & _
@@ -451,6 +455,7 @@ Public Class Container
             lblDate.Text = ""
             lblTime.Text = ""
             lblPalletCount.Text = ""
+            Me.lblContainerID.Text = ""
         End If
 
         ' When the envelope carries a container ID, Container mode is forced and Charter is
@@ -624,6 +629,8 @@ Public Class Container
         Me.txtTruckNo.Text = ""
         Me.txtContainerNo.Text = ""
         Me.txtSealNo.Text = ""
+        Me.txtTempRecorder.Text = ""
+        Me.lblContainerID.Text = ""
         _signature.ClearAll()
         TabControl1.SelectedIndex = 0
         txtEnvelope.Focus()
