@@ -21,7 +21,9 @@ Public Class ControlInvoker
 	End Sub
 
 	Sub Invoke(ByVal invoker As MethodCallInvoker, ByVal ParamArray arguments As Object())
-        argumentInvokeList.Enqueue(New MethodCall(invoker, arguments))
+        SyncLock argumentInvokeList
+            argumentInvokeList.Enqueue(New MethodCall(invoker, arguments))
+        End SyncLock
 		' Compact Framework's Control.Invoke accepts only an EventHandler, so the arguments travel
 		' through the queue.
 		control.Invoke(New EventHandler(AddressOf ControlInvoke))
@@ -33,7 +35,10 @@ Public Class ControlInvoker
 	''' </summary>
 	Private Sub ControlInvoke(ByVal sender As Object, ByVal e As EventArgs)
 		' Retrieve the next method call from the queue.
-		Dim nextMethodCall As MethodCall = DirectCast(argumentInvokeList.Dequeue(), MethodCall)
+		Dim nextMethodCall As MethodCall
+		SyncLock argumentInvokeList
+			nextMethodCall = DirectCast(argumentInvokeList.Dequeue(), MethodCall)
+		End SyncLock
 		nextMethodCall.invoker.Invoke(nextMethodCall.arguments)
 	End Sub
 
