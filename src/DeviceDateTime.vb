@@ -22,8 +22,8 @@ Public Class DeviceDateTime
 
     ''' <summary>
     ''' Writes fixed values into the Clock and Time registry keys. It has no return type and never
-    ''' assigns a result, so callers always get Nothing. Any exception is caught and dropped without
-    ''' being reported. The writes are not atomic: if opening or writing the Time key fails, the
+    ''' assigns a result, so callers always get Nothing. Any exception is caught and passed to the
+    ''' error handler. The writes are not atomic: if opening or writing the Time key fails, the
     ''' Clock values written before it stay changed.
     ''' </summary>
     Public Function SetDeviceToNzTimeZone()
@@ -288,7 +288,7 @@ Public Class DeviceDateTime
 
 
         Catch ex As Exception
-
+            cErrorHandler.ApplicationErrorHandler("DeviceDateTime", "SetDeviceToNzTimeZone", ex.Message, True)
         End Try
     End Function
 
