@@ -58,7 +58,18 @@ Partial Public Class GarnevikBinReceipts
             End If
         End Get
         Set(ByVal Value As Long)
-            txtExpectedQuantity.Text = CStr(Value)
+            Dim txtBins As TextBox
+            Select Case mlTruckDocketTabPage
+                Case 0
+                    txtBins = txtExpectedQuantity
+                Case 1
+                    txtBins = txtTab2ExpectedQuantity
+                Case 2
+                    txtBins = txtTab3ExpectedQuantity
+                Case 3
+                    txtBins = txtTab4ExpectedQuantity
+            End Select
+            txtBins.Text = CStr(Value)
         End Set
     End Property
 
