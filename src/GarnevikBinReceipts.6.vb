@@ -41,6 +41,10 @@ Partial Public Class GarnevikBinReceipts
       If CType(Mid(szBinData, 1, 4), Double) >= 9000 Then
         Cursor.Current = Cursors.Default
         Dim szYard As String = InputBox("Please enter the Yard", "Enter 9000 Series Yard", mszCurrent9000SeriesYard)
+        If Len(szYard) < 4 Then
+          szErrorMessage = "Please enter a 4 character Yard."
+          Return False
+        End If
         szTempScan = Mid(szBinData, 1, 4)
         szBinData = szYard + Mid(szBinData, 5, 6)
         mszCurrent9000SeriesYard = szYard
