@@ -14,14 +14,17 @@ Partial Public Class GarnevikBinReceipts
             objCommand = gcnn.CreateCommand
             objCommand.CommandText = "DELETE FROM tblBinLocations"
             objCommand.ExecuteNonQuery()
+            objCommand.Dispose()
 
             objCommand = gcnn.CreateCommand
             objCommand.CommandText = "DELETE FROM tblPickCo"
             objCommand.ExecuteNonQuery()
+            objCommand.Dispose()
 
             objCommand = gcnn.CreateCommand
             objCommand.CommandText = "DELETE FROM tblTruckCo"
             objCommand.ExecuteNonQuery()
+            objCommand.Dispose()
 
             objCommand = gcnn.CreateCommand
             objCommand.CommandText = "DELETE FROM tblBinTypes"
@@ -68,13 +71,6 @@ Partial Public Class GarnevikBinReceipts
 
             If gobjRFConnection.IsConnected Then
 
-                ' The cache is emptied before downloading because saving only inserts rows.
-                ' Without the purge, each online open would add the same rows again.
-                If Not pvtePurgeAllMasterdata(szErrorMessage) Then
-                    ApplicationErrorHandler("GarnevikBinReceipts", "pvtePurgeAllMasterdata", szErrorMessage, True)
-                    Exit Sub
-                End If
-
                 ' Online loading counts 9 steps: 1 for the download, 4 for the saved tables and 4
                 ' for the loaders. Offline counts 8: 4 tables read and 4 loaders. LoadingProgress
                 ' raises Maximum if more tables arrive.
@@ -85,6 +81,13 @@ Partial Public Class GarnevikBinReceipts
                     '...repositories NSSType at a later date
                     If mdstMasterdata.Tables.Contains("NSSType") Then
                         mdstMasterdata.Tables.Remove("NSSType")
+                    End If
+
+                    ' The cache is emptied after a successful download because saving only inserts rows.
+                    ' Without the purge, each online open would add the same rows again.
+                    If Not pvtePurgeAllMasterdata(szErrorMessage) Then
+                        ApplicationErrorHandler("GarnevikBinReceipts", "pvtePurgeAllMasterdata", szErrorMessage, True)
+                        Exit Sub
                     End If
 
                     If Not pvteSaveMasterDataToSQLCE(mdstMasterdata, gcnn, szErrorMessage) Then
@@ -121,6 +124,8 @@ Partial Public Class GarnevikBinReceipts
 
                 End If
             End If
+
+            szErrorMessage = Nothing
 
             ' This guards the loaders, which index rows of these tables.
             If mdstMasterdata.Tables.Count > 0 Then
@@ -342,6 +347,8 @@ DefaultSettings:
                 End While
 
                 szErrorMessage = szErrorMessage & szErrorTables
+                dtrReader.Close()
+                objCommand.Dispose()
             Next
 
             If lngColumns = 3 Then
@@ -542,6 +549,7 @@ DefaultSettings:
 
                 adpter.SelectCommand = objCommand
                 adpter.Fill(dtTable)
+                objCommand.Dispose()
                 dst.Tables.Add(dtTable)
             Next
 
