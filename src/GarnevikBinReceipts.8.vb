@@ -79,6 +79,7 @@ Partial Public Class GarnevikBinReceipts
         Dim szErrorMessage As String
         ' Every item in the docket list is a cGarnevikBinReceipt.
         If Not pvteGetBinListByDocketNumber(DirectCast(Me.cmbBinListDockets.SelectedItem, cGarnevikBinReceipt).DocketID, szErrorMessage) Then
+            cErrorHandler.ApplicationErrorHandler("GarnevikBinReceipts", "pvteGetBinListByDocketNumber", szErrorMessage, True)
 
 
         End If
@@ -163,6 +164,7 @@ Partial Public Class GarnevikBinReceipts
         ' delete the selected bin after asking the user.
         If MsgBox("Are you sure you want to delete this bin?", MsgBoxStyle.YesNo, "Delete Bin") = MsgBoxResult.Yes Then
             If Not Me.pvteDeleteBin(szErrorMessage) Then
+                cErrorHandler.ApplicationErrorHandler("GarnevikBinReceipts", "pvteDeleteBin", szErrorMessage, True)
                 Exit Sub
             End If
         End If
@@ -318,6 +320,7 @@ Partial Public Class GarnevikBinReceipts
                     Exit For
                 End If
             Next
+            dt.AcceptChanges()
 
             ' Check to see if we need to log this action.
             If Me.mobjGarnevikBinReceiptSettings.EnableLogging Then
@@ -369,9 +372,9 @@ Partial Public Class GarnevikBinReceipts
             Return True
 
         Catch exSql As SqlCeException
-
+            RadSqlHelper.GetSqlError(exSql, szErrorMessage)
         Catch exGen As Exception
-
+            szErrorMessage = exGen.Message
         Finally
             If Not sqlCommand Is Nothing Then
                 sqlCommand.Dispose()
@@ -514,6 +517,7 @@ Partial Public Class GarnevikBinReceipts
 
                 ' Create the Footer Information
                 If Not Me.pvteCreateFooter(Receipt, FileData, lCount, szErrorMessage) Then
+                    Return False
 
                 End If
 
@@ -529,6 +533,7 @@ Partial Public Class GarnevikBinReceipts
 
                 ' Delete the Bin Count for this Docket
                 If Not Me.DeleteDocketNumberBinCount(Receipt.DocketID, szErrorMessage) Then
+                    cErrorHandler.ApplicationErrorHandler("GarnevikBinReceipts", "pvteConvertBatchedDataToFile", szErrorMessage, True)
 
                 End If
 
@@ -618,6 +623,7 @@ Partial Public Class GarnevikBinReceipts
             ' The two tables are emptied by separate statements with no transaction joining them.
             sqlCommand.CommandText = "DELETE FROM tblGarnevikBinReceipts"
             sqlCommand.ExecuteNonQuery()
+            sqlCommand.Dispose()
 
             sqlCommand = BeginEnd.gcnn.CreateCommand
             sqlCommand.CommandText = "DELETE FROM tblGarnevikBinReceiptsBin"
