@@ -2,7 +2,7 @@ Imports System.Data.SqlServerCe
 Imports System.Text
 Public Class KiwiUser
 
-    Private mnUserID As Integer
+    Private mnUserID As Integer = -1
     Private mnDatabaseId As Integer
     Private mszUsername As String
     Private mszPassword As String
@@ -152,7 +152,7 @@ Public Class KiwiUser
         Dim cmd As SqlCeCommand
         Dim szSQL As StringBuilder
         Try
-            If mnUserID > 0 Then
+            If mnUserID >= 0 Then
                 szSQL = New StringBuilder
 
                 szSQL.Append("UPDATE tblKiwiUser ")
