@@ -80,6 +80,7 @@ Partial Public Class Last20Transactions
 
         Next
 
+        grd.TableStyles.Clear()
         grd.TableStyles.Add(tabstyCust)
     End Sub
 
