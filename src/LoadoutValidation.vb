@@ -95,7 +95,8 @@ Public Class LoadoutValidation
     Private Sub VC5090LoadoutValidation()
         Try
             For Each tp As TabPage In Me.TabControl1.TabPages
-                For Each ctrl As Control In tp.Controls
+                Do While tp.Controls.Count > 0
+                    Dim ctrl As Control = tp.Controls(0)
                     tp.Controls.Remove(ctrl)
 
                     Select Case tp.Text
@@ -109,7 +110,7 @@ Public Class LoadoutValidation
 
                     End Select
 
-                Next
+                Loop
             Next
 
             Me.Controls.Remove(Me.TabControl1)
@@ -148,7 +149,7 @@ Public Class LoadoutValidation
         Me.Label2.Location = New System.Drawing.Point(8, 68)
         Me.Label2.Size = New System.Drawing.Size(56, 16)
         Me.lblShipmentName.Location = New System.Drawing.Point(68, 68)
-        Me.lblShipment.Size = New System.Drawing.Size()
+        Me.lblShipmentName.Size = New System.Drawing.Size(Me.lblShipmentName.Width, 16)
 
         Me.lblDispatchPortCaption.Location = New System.Drawing.Point(156, 48)
         Me.lblDispatchPortCaption.Size = New System.Drawing.Size(120, 16)
@@ -783,7 +784,10 @@ Public Class LoadoutValidation
         sBrush = New SolidBrush(Color.LightYellow)
 
         ' Exit if no rows
-        If CType(grdPallets.DataSource, DataTable) Is Nothing Then Exit Sub
+        If CType(grdPallets.DataSource, DataTable) Is Nothing Then
+            sBrush.Dispose()
+            Exit Sub
+        End If
 
         For nRow As Integer = 0 To CType(grdPallets.DataSource, DataTable).Rows.Count - 1
 
@@ -806,21 +810,24 @@ Public Class LoadoutValidation
                 If boxRect.Y <= 10 Then
                     ' Row is under the header, skip it
                 Else
-                    boxRect.Height = boxRect.Height - 1
-                    boxRect.Width = boxRect.Width - 1
-                    e.Graphics.DrawRectangle(New Pen(Color.Red), boxRect)
+                    Using pRed As New Pen(Color.Red)
+                        boxRect.Height = boxRect.Height - 1
+                        boxRect.Width = boxRect.Width - 1
+                        e.Graphics.DrawRectangle(pRed, boxRect)
 
-                    boxRect.Height = boxRect.Height - 2
-                    boxRect.Width = boxRect.Width - 2
-                    boxRect.X += 1
-                    boxRect.Y += 1
-                    e.Graphics.DrawRectangle(New Pen(Color.Red), boxRect)
+                        boxRect.Height = boxRect.Height - 2
+                        boxRect.Width = boxRect.Width - 2
+                        boxRect.X += 1
+                        boxRect.Y += 1
+                        e.Graphics.DrawRectangle(pRed, boxRect)
+                    End Using
 
                 End If
 
             End If
 
         Next
+        sBrush.Dispose()
     End Sub
 #End Region
 End Class
