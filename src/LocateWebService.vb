@@ -88,6 +88,12 @@ Public Class LocateWebService
             txtWebserviceUrl1.Focus()
         Else
             Me.WebServiceUrl = BeginEnd.gobjSetting.WebserviceUrl
+            Dim szAddress As String = Me.WebServiceUrl
+            If szAddress.StartsWith("http://") Then szAddress = szAddress.Substring(7)
+            Dim szParts() As String = szAddress.Split(New Char() {"/"c}, 3)
+            Me.WebServiceUrl1 = szParts(0)
+            If szParts.Length > 1 Then Me.WebServiceUrl2 = szParts(1)
+            If szParts.Length > 2 Then Me.WebServiceUrl3 = szParts(2)
         End If
         ' The layout must be applied before ShowDialog, which blocks until the form closes.
         If BeginEnd.gobjSetting.IsCV30 = True Then
@@ -131,7 +137,7 @@ Public Class LocateWebService
     End Function
 
     Public Function FormIsValid() As Boolean
-        If getWebServiceUrl.Length() <= 0 Then
+        If (WebServiceUrl1 & WebServiceUrl2 & WebServiceUrl3).Length() <= 0 Then
             cErrorHandler.ApplicationErrorHandler("Please enter a valid WebService address.", True)
             Return False
         Else
