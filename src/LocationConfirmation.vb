@@ -54,6 +54,7 @@ Public Class LocationConfirmation
         LocationRow = szLocationRow
         LocationColumn = szLocationColumn
         LocationHeight = szLocationHeight
+        PalletNumber = szItem
 
         ' ShowDialog blocks until a handler hides the form, so mbReturn is read only after the
         ' operator has answered.
