@@ -109,7 +109,8 @@ Public Class MelnoTiaLoadouts
             ' captions set in the designer must therefore stay "Envelope", "Pallets" and "Order
             ' Summary".
             For Each Page In Me.tabLoadouts.TabPages
-                For Each ctlControl In Page.Controls
+                Do While Page.Controls.Count > 0
+                    ctlControl = Page.Controls(0)
                     Page.Controls.Remove(ctlControl)
                     szPageName = Page.Text
                     Select Case szPageName
@@ -120,7 +121,7 @@ Public Class MelnoTiaLoadouts
                         Case "Order Summary"
                             Me.pnlOrder.Controls.Add(ctlControl)
                     End Select
-                Next
+                Loop
             Next
 
             ' The panels then replace the tab control, side by side at x 4, 244 and 486.
@@ -875,6 +876,7 @@ Public Class MelnoTiaLoadouts
 
         Catch ex As Exception
             szErrorMessage = "pvteAddPalletToEnvelope:" & ex.Message
+            ApplicationErrorHandler("MelnoTiaLoadouts", "pvteAddPalletToEnvelope", ex.Message, True)
             Return False
 
         Finally
@@ -1180,12 +1182,16 @@ Public Class MelnoTiaLoadouts
     Private Sub txtEnvelope_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtEnvelope.TextChanged
 
         If (gobjSetting.IsCV30 And gobjSetting.IsRFID) Then
-            ' On CV30 RFID readers a 13-character entry is passed to pvteUpdateUi as if it had
-            ' been scanned.
+            ' On CV30 RFID readers a 13-character entry is looked up as an envelope at once,
+            ' without Enter.
             If Me.txtEnvelope.Text.Length = 13 Then
 
-                mszScan = Me.txtEnvelope.Text
-                pvteUpdateUi(Nothing, Nothing)
+                Dim szErrorMessage As String
+                If Not pvteGetEnvelopeDetails(Me.Envelope, szErrorMessage) Then
+                    ApplicationErrorHandler("MelnoTiaLoadouts", "txtEnvelope_TextChanged", szErrorMessage, True)
+                Else
+                    txtPalletNumber.Focus()
+                End If
             End If
         End If
 
@@ -1221,7 +1227,10 @@ Public Class MelnoTiaLoadouts
 
         nColToCheck = -1
 
-        If CType(grdOrderSummary.DataSource, DataTable) Is Nothing = True Then Exit Sub
+        If CType(grdOrderSummary.DataSource, DataTable) Is Nothing = True Then
+            SolidBrush.Dispose()
+            Exit Sub
+        End If
         If gobjSetting.EnhancedLoadouts Then
             ' Column 6 is checked in enhanced mode and column 4 otherwise. A cell whose text is
             ' "0" gets a light-green outline. Changing the summary columns shifts these indexes.
@@ -1247,14 +1256,17 @@ Public Class MelnoTiaLoadouts
                 rCell = grdOrderSummary.GetCellBounds(i, nColToCheck)
                 rCell.Height -= 1
                 rCell.Width -= 1
-                e.Graphics.DrawRectangle(New Pen(Color.LightGreen), rCell)
+                Dim penCell As New Pen(Color.LightGreen)
+                e.Graphics.DrawRectangle(penCell, rCell)
                 rCell.Height -= 2
                 rCell.Width -= 2
                 rCell.X += 1
                 rCell.Y += 1
-                e.Graphics.DrawRectangle(New Pen(Color.LightGreen), rCell)
+                e.Graphics.DrawRectangle(penCell, rCell)
+                penCell.Dispose()
             End If
         Next
+        SolidBrush.Dispose()
     End Sub
 
     Private Function ValidateLocation(ByRef szErrorMessage As String) As Boolean

@@ -40,7 +40,7 @@ Public Class cDialogs
                 Messages.Add(CStr(frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)))
                 Dim objButtons() As Button = CType(frm.GetType().GetField("buttons", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), Button())
                 Dim szAnswer As String = If(mcolAnswers.Count > 0, mcolAnswers.Dequeue(), Nothing)
-                Dim btn As Button = objButtons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso (szAnswer Is Nothing OrElse b.Text.Replace("&", "") = szAnswer))
+                Dim btn As Button = If(objButtons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso b.Text.Replace("&", "") = szAnswer), objButtons(0))
                 btn.PerformClick()
             ElseIf TypeOf frm Is ErrorForm Then
                 Messages.Add(CType(frm, ErrorForm).ErrorMessage)
