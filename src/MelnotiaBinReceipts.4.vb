@@ -793,7 +793,7 @@ Partial Public Class MelnotiaBinReceipts
         '
         Me.grdBinList.Location = New System.Drawing.Point(4, 80)
         Me.grdBinList.Size = New System.Drawing.Size(232, 120)
-        Me.grdBinList.TableStyles.Add(Me.DataGridTableStyle1)
+        Me.grdBinList.TableStyles.Add(New System.Windows.Forms.DataGridTableStyle)
         Me.grdBinList.Text = "DataGrid1"
         '
         'btnScreen6ScanBins
