@@ -71,12 +71,12 @@ Partial Public Class MelnotiaBinReceipts
                     Exit Sub
                 End If
             Else
-                ' A failed receipt number is only reported. The flow still goes on to tab 2 with
-                ' ReceiptNo as it stands, which is 0 after pvteOpenTab1.
+                ' A failed receipt number is reported and the form stays on tab 1.
                 If Not pvteGetReceiptNumber(szErrorMessage) Then 'If this function is called correctly, then this should be the first time 'next' is pressed - ie. On the first tab
                     mbFormIsLoading = True
                     MsgBox(szErrorMessage, MsgBoxStyle.Exclamation, "KiwiPlus Error")
                     mbFormIsLoading = False
+                    Exit Sub
                 End If
             End If
             ' From here on Note is never empty; a blank note becomes a single space.
@@ -262,6 +262,9 @@ Partial Public Class MelnotiaBinReceipts
         End Try
     End Sub
     Private Sub pvteCreateTab1Labels()
+        Static bTab1LabelsCreated As Boolean
+        If bTab1LabelsCreated Then Exit Sub
+        bTab1LabelsCreated = True
         Dim locLabelPoint As New Point
         Dim sizeLabel As New Size
         sizeLabel.Width = 56
@@ -318,6 +321,9 @@ Partial Public Class MelnotiaBinReceipts
         Cursor.Current = Cursors.Default
     End Sub
     Private Sub pvteCreateTab2Labels()
+        Static bTab2LabelsCreated As Boolean
+        If bTab2LabelsCreated Then Exit Sub
+        bTab2LabelsCreated = True
         Dim locLabelPoint As New Point
         Dim sizeLabel As New Size
         Dim szText As String
@@ -413,10 +419,13 @@ Partial Public Class MelnotiaBinReceipts
         Cursor.Current = Cursors.Default
     End Sub
     Private Sub pvteCreateTab3Labels()
+        Static bTab3LabelsCreated As Boolean
+        If bTab3LabelsCreated Then Exit Sub
+        bTab3LabelsCreated = True
         Dim locLabelPoint As New Point
         Dim sizeLabel As New Size
         Dim szText As String
-        For i As Short = 1 To 9 'Create the 'Tab3' Labels
+        For i As Short = 1 To 8 'Create the 'Tab3' Labels
             Dim Label As New Label
             Select Case i
                 Case 1
@@ -503,9 +512,9 @@ Partial Public Class MelnotiaBinReceipts
             btnScreen4DateFoward.Enabled = False
         End If
 
-        ' Save is disabled only once scanned exceeds the expected count. At 10 of 10 it stays
-        ' enabled; at 11 of 10 it is disabled.
-        If mnBinsScanned > NoOfBins Then
+        ' Save is disabled once scanned reaches the expected count. At 10 of 10 it is
+        ' disabled.
+        If mnBinsScanned >= NoOfBins Then
             btnManualBinSave.Enabled = False
         Else
             btnManualBinSave.Enabled = True
@@ -515,6 +524,9 @@ Partial Public Class MelnotiaBinReceipts
         Cursor.Current = Cursors.Default
     End Sub
     Private Sub pvteCreateTab4Labels()
+        Static bTab4LabelsCreated As Boolean
+        If bTab4LabelsCreated Then Exit Sub
+        bTab4LabelsCreated = True
         Dim locLabelPoint As New Point
         Dim sizeLabel As New Size
         Dim szText As String
