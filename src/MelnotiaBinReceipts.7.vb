@@ -81,11 +81,12 @@ Partial Public Class MelnotiaBinReceipts
 
         If gwebKiwi.DeleteBin(gszUserName, gszDatabaseConnection, szReceiptNo, szBinNumber, bZone, localhost1.eSite.eMelnotia, szErrorMessage) Then
             BinsScanned -= 1
+            pvteDeleteBin = True
             If gwebKiwi.GetBinList(gszUserName, gszDatabaseConnection, dstBinList, ReceiptNo.ToString, localhost1.eSite.eMelnotia, szErrorMessage) Then
                 '5 Show the BinList Form
                 grdBinList.DataSource = dstBinList.Tables("BinList")
 
-                If dstBinList.Tables.Count > 0 Then
+                If Not dstBinList.Tables("BinList") Is Nothing AndAlso dstBinList.Tables("BinList").Rows.Count > 0 Then
                     bHaveBins = True
                 Else
                     bHaveBins = False
@@ -169,13 +170,15 @@ Partial Public Class MelnotiaBinReceipts
                 objCommand.CommandText = szSQL
                 objCommand.CommandType = CommandType.Text
 
-                Dim objDR As SqlCeDataReader
-                objDR = objCommand.ExecuteReader
-                Do While objDR.Read
-                    If objDR("NoOfRecords") > 0 Then
-                        lCount += 1
-                    End If
-                Loop
+                Using objDR As SqlCeDataReader = objCommand.ExecuteReader
+                    Do While objDR.Read
+                        If objDR("NoOfRecords") > 0 Then
+                            lCount += 1
+                        End If
+                    Loop
+                End Using
+                objCommand.Dispose()
+                objCommand = Nothing
 
             Next
 
@@ -410,6 +413,7 @@ Partial Public Class MelnotiaBinReceipts
                 cmd.CommandText = "SELECT * FROM " & szTableName
                 da.SelectCommand = cmd
                 da.Fill(dtTable)
+                cmd.Dispose()
 
                 dst.Tables.Add(dtTable)
             Next
@@ -422,6 +426,9 @@ Partial Public Class MelnotiaBinReceipts
                 da.Dispose()
             End If
             da = Nothing
+            If Not cmd Is Nothing Then
+                cmd.Dispose()
+            End If
         End Try
 
     End Function
@@ -495,6 +502,7 @@ Partial Public Class MelnotiaBinReceipts
                     mbFormIsLoading = False
                 End If
             Else
+                szErrorMessage = "The bin code must be 14 characters."
                 mbFormIsLoading = True
                 MsgBox(szErrorMessage)
                 mbFormIsLoading = False
