@@ -7,6 +7,7 @@ Partial Public Class MessageDisplay
     End Sub
 
     Private mszMessageID As String = ""
+    Private mbAcknowledged As Boolean = False
 
     Public Event UserHasAcknowledged(ByVal szMessageID As String)
 
@@ -32,9 +33,11 @@ Partial Public Class MessageDisplay
 
             ' A row marked Y is already acknowledged, so Ack starts disabled.
             If row.Item("Ack") = "Y" Then
+                mbAcknowledged = True
                 btnAck.Enabled = False
             Else
-                btnAck.Enabled = True
+                mbAcknowledged = False
+                btnAck.Enabled = gobjRFConnection.IsConnected
             End If
 
             ' Each OpenForm call adds this handler, so each opening needs a matching CloseForm to
@@ -55,7 +58,7 @@ Partial Public Class MessageDisplay
             Select Case MessageClass
                 ' Only link-state messages are handled; args carries the new connected state.
                 Case cObjectEvents.eMessageClass.RFAvailable
-                    btnAck.Enabled = CBool(args)
+                    btnAck.Enabled = CBool(args) AndAlso Not mbAcknowledged
             End Select
 
         Catch ex As Exception
@@ -79,6 +82,7 @@ Partial Public Class MessageDisplay
 
     Private Sub btnAck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAck.Click
         RaiseEvent UserHasAcknowledged(Me.mszMessageID)
+        mbAcknowledged = True
         ' Disabled after raising, so one press sends one acknowledgement for this message.
         btnAck.Enabled = False
     End Sub
