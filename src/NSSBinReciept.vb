@@ -478,14 +478,17 @@ SetupScanning:
       cmd = gcnn.CreateCommand()
       cmd.CommandText = "DELETE FROM tblBinLocations"
       cmd.ExecuteNonQuery()
+      cmd.Dispose()
 
       cmd = gcnn.CreateCommand()
       cmd.CommandText = "DELETE FROM tblTruckCo"
       cmd.ExecuteNonQuery()
+      cmd.Dispose()
 
       cmd = gcnn.CreateCommand()
       cmd.CommandText = "DELETE FROM tblBinTypes"
       cmd.ExecuteNonQuery()
+      cmd.Dispose()
 
 
       cmd = gcnn.CreateCommand()
@@ -743,7 +746,8 @@ SetupScanning:
         ' The docket is inserted before the bin because SaveBin uses the DocketID that SaveDocket
         ' loads back by number.
         If Not SaveDocket(szErrorMessage) Then
-          MsgBox("SaveDocket :" + szErrorMessage)
+          szErrorMessage = "SaveDocket :" + szErrorMessage
+          Return False
         End If
       End If
 
@@ -1069,8 +1073,8 @@ SetupScanning:
   ''' </summary>
   Private Function GetDocketID(ByVal szDocketNumber As String, ByRef szErrorMessage As String) As Boolean
     Dim cmd As SqlServerCe.SqlCeCommand
+    Dim drReader As SqlServerCe.SqlCeDataReader
     Try
-      Dim drReader As SqlServerCe.SqlCeDataReader
       Dim commSQL As String
       commSQL = "SELECT fldNSSDocketID FROM tblNSSDocket WHERE fldDocketNumber = @DocketNumber"
 
@@ -1092,6 +1096,11 @@ SetupScanning:
         cmd.Dispose()
       End If
       cmd = Nothing
+      If drReader IsNot Nothing AndAlso drReader.IsClosed = False Then
+        drReader.Close()
+        drReader.Dispose()
+      End If
+      drReader = Nothing
     End Try
   End Function
 
@@ -1544,6 +1553,7 @@ SetupScanning:
       cmd = gcnn.CreateCommand()
       cmd.CommandText = "DELETE FROM tblNSSDocket"
       cmd.ExecuteNonQuery()
+      cmd.Dispose()
 
       cmd = gcnn.CreateCommand()
       cmd.CommandText = "DELETE FROM tblNSSBin"
