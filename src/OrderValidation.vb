@@ -241,7 +241,10 @@ Public Class OrderValidation : Inherits System.Windows.Forms.Form
 
                 ' An empty order number is ignored.
                 If Me.OrderNumber.Length > 0 Then
-                    pvteProcessOrder(Me.OrderNumber, szErrorMessage)
+                    If Not pvteProcessOrder(Me.OrderNumber, szErrorMessage) Then
+                        Me.NumberOfPallets = 0
+                        cErrorHandler.ApplicationErrorHandler("OrderValidation", "txtOrder_KeyPress", szErrorMessage, True)
+                    End If
                 End If
                 ' Cancel Form
             ElseIf e.KeyChar = System.Convert.ToChar(Keys.Escape) Then
