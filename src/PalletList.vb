@@ -21,6 +21,8 @@ Partial Public Class PalletList
     Private mobjOSD As OnScreenData
     Private mszScan As String
     Private mbInOtherForm As Boolean
+    Private mbAcknowledged As Boolean
+    Private mintClickRow As Integer = -1
 
     Public Sub New()
         MyBase.New()
@@ -91,14 +93,18 @@ Partial Public Class PalletList
             '
             AddHandler gobjEvents.evtSendMessage, AddressOf mobjObjectEvents_evtSendMessage
             '
+            mbAcknowledged = False
             If CObj(row.Item("Ack")) = "Y" Then
                 btnAck.Enabled = False
+                mbAcknowledged = True
             End If
             '
             'Get the PalletListRecord from the database.
             'Do not filter the pallets accessed here as this will be done when the Filter Index Changes, and when the form opens.
             If Not gwebKiwi.GetPalletList(gszUserName, gszDatabaseConnection, mdat, CStr(row.Item("ID")), szError) Then
                 MsgBox("OpenForm :" & szError)
+                Call CloseForm()
+                Exit Sub
             End If
 
             'The following will weed out the existing PalletList by filtering out
@@ -271,7 +277,11 @@ Partial Public Class PalletList
                 End If
             Next
 
-            grd.DataSource = dt
+            If cmbFilter.SelectedIndex = 0 Then
+                grd.DataSource = dt
+            Else
+                cmbFilter_SelectedIndexChanged(cmbFilter, EventArgs.Empty)
+            End If
 
             ' This opens the same task form as btn_Click, so keep the two in step. For an unknown
             ' type nothing opens and mbInOtherForm stays False.
@@ -403,7 +413,7 @@ Partial Public Class PalletList
             Select Case MessageClass
 
                 Case cObjectEvents.eMessageClass.RFAvailable
-                    btnAck.Enabled = CBool(args)
+                    btnAck.Enabled = CBool(args) AndAlso Not mbAcknowledged
 
             End Select
 
@@ -486,6 +496,7 @@ Partial Public Class PalletList
                 '
                 RaiseEvent UserHasAcknowledged(mszMessageID)
                 btnAck.Enabled = False
+                mbAcknowledged = True
                 '
                 ResetUserTimeout()
             End If
@@ -549,10 +560,11 @@ Partial Public Class PalletList
         Try
 
             ' The first click only arms the flag and the second click acts. There is no time
-            ' limit, so any two clicks count. The flag is cleared only after a full pass at the
+            ' limit, so any two clicks on the same row count. The flag is cleared only after a full pass at the
             ' end of this routine. It stays set if the filter check below exits early.
-            If mbDoubleClick = False Then
+            If mbDoubleClick = False OrElse mintClickRow <> grd.CurrentRowIndex Then
                 mbDoubleClick = True
+                mintClickRow = grd.CurrentRowIndex
                 Exit Sub
             End If
             '
