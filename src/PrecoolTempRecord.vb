@@ -75,6 +75,7 @@ Public Class PrecoolTempRecord
 
             If gwebKiwi.GetRFIDPreCoolers(mdst, szErrorMessage) = False Then
                 MsgBox(szErrorMessage)
+                Call UnSetupScanner()
                 Exit Sub
             End If
 
@@ -119,6 +120,7 @@ Public Class PrecoolTempRecord
 
 
         Catch ex As Exception
+            Call UnSetupScanner()
             MsgBox("OpenForm :" + ex.Message)
         Finally
             Cursor.Current = Cursors.Default
@@ -289,6 +291,12 @@ Public Class PrecoolTempRecord
             End If
         End If
 
+
+        If cmbRoom.SelectedIndex = 0 Then
+            MsgBox("Please select a PreCooler")
+            cmbRoom.Focus()
+            Exit Sub
+        End If
 
         If CType(cmbRoom.SelectedItem, ComboBoxItem).DateTimeStarted = UNSTARTED Then
             intQuantity = txtExpectedQuantity.Text
@@ -549,11 +557,13 @@ Public Class PrecoolTempRecord
         If txtStartPallet.Text.Length = 0 Then
             MsgBox("Please scan/enter a Pallet")
             txtStartPallet.Focus()
+            Exit Sub
         End If
         If IsNumeric(txtStartPallet.Text) = False Or txtStartPallet.Text.Length <> 8 Then
             MsgBox("Please scan/enter a valid Pallet")
             txtStartPallet.Focus()
             txtStartPallet.SelectAll()
+            Exit Sub
         End If
         ' Validate there is a start temperature
         If txtStartTemp.Text.Length = 0 Then
@@ -632,6 +642,7 @@ Public Class PrecoolTempRecord
 
             CloseForm()
         Catch ex As Exception
+            MsgBox("btnSendStartRecords :" + ex.Message)
         Finally
             Cursor.Current = Cursors.Default
         End Try
@@ -692,6 +703,7 @@ Public Class PrecoolTempRecord
             CloseForm()
 
         Catch ex As Exception
+            MsgBox("btnSend3 :" + ex.Message)
         Finally
             Cursor.Current = Cursors.Default
         End Try
