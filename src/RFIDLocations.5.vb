@@ -641,11 +641,13 @@ Partial Public Class RFIDLocations
                 Return False
             End If
 
-            ' With zero rows, the grid keeps whatever it showed before. If the named table is
+            ' With zero rows, the grid is cleared. If the named table is
             ' missing, the error goes to the handler and the function returns False.
             If mdatLastTransactions.Tables.Item("LastTenTransactions").Rows.Count > 0 Then
                 datLastTransactions.DataSource = mdatLastTransactions.Tables("LastTenTransactions")
                 datLastTransactions.Refresh()
+            Else
+                datLastTransactions.DataSource = Nothing
             End If
 
             Return True
