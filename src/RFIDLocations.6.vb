@@ -213,6 +213,7 @@ Partial Public Class RFIDLocations
         Cursor.Current = Cursors.WaitCursor
 
         If Not GetRoomQueryDataFromKiwiPlus(szError) Then
+            Cursor.Current = System.Windows.Forms.Cursors.Default
             MsgBox(szError)
             Exit Sub
         End If
