@@ -82,10 +82,10 @@ Public Class RadSqlHelper
         Try
             Dim previousVolume As UInt32 = S.GetVolume()
             S.SetVolume(Convert.ToUInt32(&HFFFFFFFFL))
-            S.SetVolume(previousVolume)
             ' decode.wav is read from the program's folder. Failures show a message box instead of
             ' throwing.
             S.PlaySound(RadSqlHelper.GetCurrentPath & "\decode.wav", IntPtr.Zero, Flag)
+            S.SetVolume(previousVolume)
         Catch ex As Exception
             MsgBox("MenuItem19_Click :" & ex.Message())
         Finally
@@ -110,7 +110,10 @@ Public Class RadSqlHelper
             ' The argument order differs from this method's parameter list: total bytes comes
             ' before total free bytes, matching the API declaration.
             result = GetDiskFreeSpaceEx(szPath, FreeBytesAvailable, TotalNumberOfBytes, TotalNumberOfFreeBytes)
-            Return True
+            If Not result Then
+                szErrorMessage = "GetDiskFreeSpaceEx failed: " & Marshal.GetLastWin32Error().ToString()
+            End If
+            Return result
         Catch ex As Exception
             szErrorMessage = ex.Message()
         End Try
@@ -328,9 +331,12 @@ SaveDone:
             BeginEnd.gcnn = New SqlCeConnection(ConnString)
             BeginEnd.gcnn.Open()
             Return True
-        Catch ex As Exception
+        Catch ex As SqlCeException
             szErrorMessage = "Begin.End.pvteConnectToDatabase:"
             GetSqlError(ex, szErrorMessage)
+            Return False
+        Catch ex As Exception
+            szErrorMessage = "Begin.End.pvteConnectToDatabase:" & ex.Message
             Return False
         End Try
     End Function
@@ -342,6 +348,7 @@ SaveDone:
             If cnn.State = ConnectionState.Open Then
                 cnn.Close()
                 cnn.Dispose()
+                Return True
             End If
         End If
 
