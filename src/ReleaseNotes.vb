@@ -49,6 +49,8 @@ Public Class ReleaseNotes
             Loop Until (sLine Is Nothing)
 
         Catch ex As Exception
+        Finally
+            If sw IsNot Nothing Then sw.Close()
         End Try
     End Sub
     '</Add file to listbox>
@@ -68,7 +70,7 @@ Public Class ReleaseNotes
                     Try
                         ' On the last word, x + 1 runs past the array, so the catch below appends
                         ' that word and adds the final piece.
-                        If tmpStr.Length < MAXIMUM_SIZE And tmpStr.Length + tmpArray(x + 1).Length < MAXIMUM_SIZE Then
+                        If tmpStr.Length = 0 Or (tmpStr.Length < MAXIMUM_SIZE And tmpStr.Length + tmpArray(x + 1).Length < MAXIMUM_SIZE) Then
                             tmpStr = tmpStr + " " + tmpArray(x)
                             ' Counts words placed, so Continue Do resumes at the first word not
                             ' yet added.
@@ -105,7 +107,10 @@ Public Class ReleaseNotes
             e.DrawBackground(Color.White)
             sfont = Me.Font
         End If
-        e.Graphics.DrawString(lst.Items(e.Index).ToString, sfont, New SolidBrush(Color.Black), e.Bounds.X + 2, e.Bounds.Y)
+        Using brush As New SolidBrush(Color.Black)
+            e.Graphics.DrawString(lst.Items(e.Index).ToString, sfont, brush, e.Bounds.X + 2, e.Bounds.Y)
+        End Using
+        If sfont IsNot Me.Font Then sfont.Dispose()
     End Sub
 #End Region
 
