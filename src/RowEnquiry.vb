@@ -275,6 +275,7 @@ Public Class Row
             Next
             Return True
         Catch ex As Exception
+            szErrorMessage = "Row.ImportRowDataset:" & ex.Message
         End Try
 
     End Function
@@ -410,9 +411,9 @@ Public Class Row
 
         Try
             cmdSql = cnn.CreateCommand
-            ' IDENTITY(0,1) gives the first record ID 0. Level names hold up to 5 characters and
+            ' IDENTITY(1,1) gives the first record ID 1. Level names hold up to 5 characters and
             ' row names up to 64. This fails if the table already exists.
-            cmdSql.CommandText = "CREATE TABLE tblRow(fldRowID int IDENTITY(0,1) PRIMARY KEY, " & _
+            cmdSql.CommandText = "CREATE TABLE tblRow(fldRowID int IDENTITY(1,1) PRIMARY KEY, " & _
                                         " fldRow nvarchar(64), " & _
                                         "fldUseLevel int, " & _
                                         "fldLevelTop nvarchar(5), " & _
