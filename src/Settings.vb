@@ -159,6 +159,7 @@ Public Class Settings
 
             If RadSqlHelper.LoadLocationPrefixes(dtb, szErrorMessage) = False Then
                 MsgBox(szErrorMessage)
+                closeForm()
                 ' Exiting here skips selecting the first tab and showing the form.
                 Exit Sub
             Else
@@ -181,7 +182,8 @@ Public Class Settings
 
             For Each tpPage In Me.TabControl1.TabPages
 
-                For Each ctlControl In tpPage.Controls
+                Do While tpPage.Controls.Count > 0
+                    ctlControl = tpPage.Controls(0)
                     ' Each control is taken off its page and added to the panel named by the page
                     ' title. Controls on pages with other titles, such as Batched Locations and
                     ' Location Prefix, are not added to any panel.
@@ -200,7 +202,7 @@ Public Class Settings
                             pnlCustomSettings.Controls.Add(ctlControl)
                     End Select
 
-                Next
+                Loop
 
             Next
 
@@ -357,7 +359,8 @@ Public Class Settings
             End If
 
             ' The pair not in use is passed to its setters as NONE before copying. A setter
-            ' changes its combo only when an item carries that value.
+            ' changes its combo only when an item carries that value, so the record below is
+            ' given NONE directly for the pair not in use.
             If CustomMode() Then
                 LocationMode = cLocationSettings.eLocationMode.SCAN_MODE_NONE
                 SaveOnField = cLocationSettings.eSaveOn.eTI_NONE
@@ -399,16 +402,16 @@ Public Class Settings
                 .VisibleRow = Me.VisibleRow
                 .VisibleColumn = Me.VisibleColumn
                 .VisibleHeight = Me.VisibleHeight
-                .LocationMode = Me.LocationMode
-                .SaveOnField = Me.SaveOnField
+                .LocationMode = CType(IIf(Me.CustomMode, cLocationSettings.eLocationMode.SCAN_MODE_NONE, Me.LocationMode), cLocationSettings.eLocationMode)
+                .SaveOnField = CType(IIf(Me.CustomMode, cLocationSettings.eSaveOn.eTI_NONE, Me.SaveOnField), cLocationSettings.eSaveOn)
                 .UsingConfirmation = Me.UsingConfirmation
                 .UseCheckDigit = Me.UseCheckDigit
                 .CustomMode = Me.CustomMode
                 .CascadeLocationClearing = Me.CascadeLocationClearing
-                .CustomPalletMode = Me.CustomPalletMode()
-                .CustomPalletSaveOn = Me.CustomPalletSaveOn()
-                .CustomBinMode = Me.CustomBinMode()
-                .CustomBinSaveOn = Me.CustomBinSaveOn()
+                .CustomPalletMode = CType(IIf(Me.CustomMode, Me.CustomPalletMode(), cLocationSettings.eLocationMode.SCAN_MODE_NONE), cLocationSettings.eLocationMode)
+                .CustomPalletSaveOn = CType(IIf(Me.CustomMode, Me.CustomPalletSaveOn(), cLocationSettings.eSaveOn.eTI_NONE), cLocationSettings.eSaveOn)
+                .CustomBinMode = CType(IIf(Me.CustomMode, Me.CustomBinMode(), cLocationSettings.eLocationMode.SCAN_MODE_NONE), cLocationSettings.eLocationMode)
+                .CustomBinSaveOn = CType(IIf(Me.CustomMode, Me.CustomBinSaveOn(), cLocationSettings.eSaveOn.eTI_NONE), cLocationSettings.eSaveOn)
                 .SaveBarcode = Me.SaveBarcode
                 .ClientSideValidation = Me.ClientSideValidation
                 .EnableLogging = Me.EnableLogging
@@ -1095,7 +1098,7 @@ Public Class Settings
             Return Me.chkEnableLogging.CheckState
         End Get
         Set(ByVal Value As Boolean)
-            Me.chkEnableLogging.CheckState = Value
+            Me.chkEnableLogging.Checked = Value
         End Set
     End Property
 
@@ -1104,7 +1107,7 @@ Public Class Settings
             Return Me.chkDisableModeButton.CheckState
         End Get
         Set(ByVal Value As Boolean)
-            Me.chkDisableModeButton.CheckState = CType(Value, CheckState)
+            Me.chkDisableModeButton.Checked = Value
         End Set
     End Property
 
@@ -1148,6 +1151,8 @@ Public Class Settings
     End Sub
     Private Sub Settings_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         closeForm()
+        e.Cancel = True
+        Me.Hide()
 
 
     End Sub
