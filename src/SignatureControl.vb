@@ -173,6 +173,7 @@ Public Class SignatureControl
             Next
             SW.Close()
         Catch ex As Exception
+            If SW IsNot Nothing Then SW.Close()
             Throw
         End Try
     End Sub
@@ -346,8 +347,12 @@ Public Class SignatureControl
     ''' </summary>
     Private Sub LoadBackgroundImage()
         Try
+            Dim OldImage As Bitmap = BackGroundImage
+            Dim OldGraphics As Graphics = GraphicsHandle
             BackGroundImage = LoadImage("sign here.png")
             GraphicsHandle = Graphics.FromImage(BackGroundImage)
+            If OldGraphics IsNot Nothing Then OldGraphics.Dispose()
+            If OldImage IsNot Nothing Then OldImage.Dispose()
         Catch ex As Exception
             Throw
         End Try
