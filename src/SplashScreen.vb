@@ -250,6 +250,7 @@ Partial Public Class SplashScreen
                     cErrorHandler.WriteToLog("BeginEnd", "WebService not found exiting Applciation", False)
                     MsgBox("Without a connection to the Webservice, Kiwi RF is unable to validate transactions Track and Trace Transactions.", MsgBoxStyle.Exclamation, "Kiwi RF")
                     Application.Exit()
+                    Exit Sub
                 Else
                     ' The found address is saved so the next start skips the check.
                     gobjSetting.SaveSettings(GetPermanentMemoryPath)
