@@ -51,6 +51,7 @@ Partial Public Class TemperatureRecording
     Public Sub OpenForm(ByRef tmr As System.Windows.Forms.Timer)
         Dim szErrorMessage As String = String.Empty
         Dim dst As New DataSet("Rooms")
+        Dim bShown As Boolean = False
 
         Try
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
@@ -165,12 +166,21 @@ Partial Public Class TemperatureRecording
             ' The loading flag is cleared before Show so that user changes from here on are
             ' handled.
             Me.Show()
+            bShown = True
 
         Catch ex As Exception
-            ' Any exception ends the open without a message and without showing the form.
+            ' Any exception ends the open without showing the form.
+            MsgBox("Open Form Exception :" & ex.Message)
             Return
         Finally
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            ' If the form was not shown, scans are released and the timer is turned back on.
+            If bShown = False Then
+                pvteUnSetupScanner()
+                If CBool(gobjSetting.UserTimeout) = True Then
+                    tmr.Enabled = True
+                End If
+            End If
 
         End Try
 
@@ -536,12 +546,12 @@ Partial Public Class TemperatureRecording
         Dim szErrorMessage As String
         Dim szSQL As String
         'Delete and insert record in Header Table
+        If cmbRoom.SelectedIndex = 0 Then
+            MsgBox("Please select a Room!", MsgBoxStyle.Exclamation, "No Room")
+            Exit Sub
+        End If
         If mbHeaderIsDirty = True Then
             'DELETE 
-            If cmbRoom.SelectedIndex = 0 Then
-                MsgBox("Please select a Room!", MsgBoxStyle.Exclamation, "No Room")
-                Exit Sub
-            End If
             szSQL = "DELETE tblTemperatureHeader WHERE fldRoom =@p0"
             If ExecuteQueryWithValues(BeginEnd.gcnn, szSQL, szErrorMessage, cmbRoom.Text) = False Then
                 MsgBox(szErrorMessage)
@@ -622,8 +632,8 @@ Partial Public Class TemperatureRecording
             Exit Sub
         End Try
 
-        szSQL = "DELETE FROM tblTemperatureHeaderAirTemp WHERE fldSampleNo =@p0 AND fldTemperature =@p1"
-        If ExecuteQueryWithValues(BeginEnd.gcnn, szSQL, szErrorMessage, CStr(aRow.Item(0)), CStr(aRow.Item(1))) = False Then
+        szSQL = "DELETE FROM tblTemperatureHeaderAirTemp WHERE fldSampleNo =@p0 AND fldTemperature =@p1 AND fldRoom =@p2"
+        If ExecuteQueryWithValues(BeginEnd.gcnn, szSQL, szErrorMessage, CStr(aRow.Item(0)), CStr(aRow.Item(1)), cmbRoom.Text) = False Then
             MsgBox(szErrorMessage)
             Exit Sub
         Else
