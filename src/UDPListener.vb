@@ -13,12 +13,14 @@ Public Class UDPListener
 
     Private mThread As Thread
     Private mlPortToListenOn As Integer
+    Private mbStopping As Boolean
 #End Region
 
 #Region "Public Functions"
 
     Public Sub StartListening()
         Try
+            mbStopping = False
             mThread = New Thread(AddressOf ReceiveData)
             mThread.Start()
         Catch ex As Threading.ThreadStateException
@@ -46,7 +48,9 @@ Public Class UDPListener
             Listener.Close()
             Listener = Nothing
             '----- Raise the event
-            RaiseEvent RecievedData(Encoding.ASCII.GetString(Response, 0, Response.Length))
+            If Not mbStopping Then
+                RaiseEvent RecievedData(Encoding.ASCII.GetString(Response, 0, Response.Length))
+            End If
 
         Catch ex As Exception
             MsgBox("Listener.RecieveData.Exception - Port :" & Me.mlPortToListenOn.ToString & ", Error :" & ex.Message)
@@ -58,6 +62,7 @@ Public Class UDPListener
 
     Public Sub StopListenning()
         ' Receive blocks until a datagram arrives, so sending to our own port ends the wait.
+        mbStopping = True
         BeginEnd.SendMessage("127.0.0.1", mlPortToListenOn, "terminate", "")
         mThread = Nothing
     End Sub
