@@ -207,6 +207,12 @@ Public Class UserMessages
                         Exit For
                     End If
                 Next
+                For Each drv In CType(grd.DataSource, DataTable).Rows
+                    If drv("ID") = szMessageID Then
+                        drv("IsNew") = ""
+                        Exit For
+                    End If
+                Next
                 Select Case row.Item("Type")
                     Case "MSG", "INS"
                         ' Each detail form is created once and reused for later selections.
@@ -300,6 +306,7 @@ Public Class UserMessages
                 Cursor.Current = Cursors.WaitCursor
                 If Not RadSqlHelper.GetUsersMessagesFromKiwiPlus(mdatUserMessages, #1/1/2000#, fMessagesFound, szErrorString) Then
                     If szErrorString.Length > 0 Then
+                        MsgBox("btnRefreshMessages_Click :" & szErrorString)
                     Else
                         grd.DataSource = mdatUserMessages.Tables("Messages")
                     End If
@@ -316,6 +323,7 @@ Public Class UserMessages
             End If
 
         Catch ex As Exception
+            MsgBox("btnRefreshMessages_Click :" & ex.Message)
         Finally
             Cursor.Current = Cursors.Default
         End Try
@@ -361,6 +369,7 @@ Public Class UserMessages
                     End If
                 Next
                 grd.DataSource = mdatUserMessages.Tables("Messages")
+                cmbFilter.SelectedIndex = 0
             End If
         Catch ex As Exception
             MsgBox("btnMessageComplete_Click :" & ex.Message)
@@ -427,6 +436,7 @@ Public Class UserMessages
         sb = New SolidBrush(System.Drawing.Color.LightYellow)
 
         If CType(grd.DataSource, DataTable) Is Nothing Then
+            sb.Dispose()
             Exit Sub
         End If
         '*** Loop through grid checking for the NewMessage flag***
@@ -458,27 +468,32 @@ Public Class UserMessages
                 rec = CType(grd, DataGrid).GetCellBounds(i, 0)
                 rec.Height = rec.Height - 1
                 rec.Width = rec.Width - 1
-                e.Graphics.DrawRectangle(New Pen(Color.Red), rec)
-                rec.Height = rec.Height - 2
-                rec.Width = rec.Width - 2
-                rec.X = rec.X + 1
-                rec.Y = rec.Y + 1
-                e.Graphics.DrawRectangle(New Pen(Color.Red), rec)
+                Using penRed As New Pen(Color.Red)
+                    e.Graphics.DrawRectangle(penRed, rec)
+                    rec.Height = rec.Height - 2
+                    rec.Width = rec.Width - 2
+                    rec.X = rec.X + 1
+                    rec.Y = rec.Y + 1
+                    e.Graphics.DrawRectangle(penRed, rec)
+                End Using
 
             End If
             If bYellowIsFound Then
                 rec = CType(grd, DataGrid).GetCellBounds(i, 0)
                 rec.Height = rec.Height - 1
                 rec.Width = rec.Width - 1
-                e.Graphics.DrawRectangle(New Pen(Color.Yellow), rec)
-                rec.Height = rec.Height - 2
-                rec.Width = rec.Width - 2
-                rec.X = rec.X + 1
-                rec.Y = rec.Y + 1
-                e.Graphics.DrawRectangle(New Pen(Color.Yellow), rec)
+                Using penYellow As New Pen(Color.Yellow)
+                    e.Graphics.DrawRectangle(penYellow, rec)
+                    rec.Height = rec.Height - 2
+                    rec.Width = rec.Width - 2
+                    rec.X = rec.X + 1
+                    rec.Y = rec.Y + 1
+                    e.Graphics.DrawRectangle(penYellow, rec)
+                End Using
 
             End If
         Next
+        sb.Dispose()
 
     End Sub
 
