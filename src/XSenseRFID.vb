@@ -224,6 +224,16 @@ Public Class XSenseRFID
     End Sub
 
 
+    Private Sub txtPalletNumber_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPalletNumber.TextChanged
+        Me.mbGoodPalletNumber = False
+        Me.btnSend.Enabled = False
+    End Sub
+
+    Private Sub txtXSenseTag_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtXSenseTag.TextChanged
+        Me.mbGoodXSenseTag = False
+        Me.btnSend.Enabled = False
+    End Sub
+
     Private Sub txtPalletNumber_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtPalletNumber.KeyDown
         ' Enter (key code 13) sends typed text down the same path as a scan.
         If e.KeyCode = 13 Or e.KeyCode = 13 Then
