@@ -111,9 +111,12 @@ Public Class cErrorHandler
             ' The inner Try only decides bAppend. Errors while opening or writing the file go to
             ' the outer handlers and are shown in a MsgBox.
             objLogStream = New IO.StreamWriter(szDirectoryPath & szFileName, bAppend)
-            objLogStream.WriteLine(szMessageLog)
-            objLogStream.Flush()
-            objLogStream.Close()
+            Try
+                objLogStream.WriteLine(szMessageLog)
+                objLogStream.Flush()
+            Finally
+                objLogStream.Close()
+            End Try
         Catch exIO As System.IO.IOException
             MsgBox("WriteToLog.IOException :" & exIO.Message)
         Catch ex As Exception
