@@ -256,10 +256,6 @@ Public Class cGarnevikBinReceipt
             szErrorMessage = ex.Message
         Finally
 
-            If bEnableLogging = True Then
-                cErrorHandler.WriteToLog("GarnevikBins", szLogMessage, True)
-            End If
-
             If Not lclCmd Is Nothing Then
                 lclCmd.Dispose()
             End If
@@ -296,6 +292,10 @@ Public Class cGarnevikBinReceipt
         Catch SQLex As SqlCeException
             szErrorMessage = SQLex.Message
         Finally
+
+            If Not lclRdr Is Nothing Then
+                lclRdr.Dispose()
+            End If
 
             If Not lclCmd Is Nothing Then
                 lclCmd.Dispose()
@@ -339,6 +339,10 @@ Public Class cGarnevikBinReceipt
         Catch SQLex As SqlCeException
             szErrorMessage = SQLex.Message
         Finally
+
+            If Not lclRdr Is Nothing Then
+                lclRdr.Dispose()
+            End If
 
             If Not lclCmd Is Nothing Then
                 lclCmd.Dispose()
