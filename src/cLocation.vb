@@ -49,6 +49,7 @@ Public Class cLocation
         Dim rdr As SqlCeDataReader
         Dim nID As Integer
         Dim szSQL As String
+        Dim cndb As SqlCeCommand
         Try
             ' This also sets a global flag as a side effect, so other code reading
             ' gbUseZILFirstPallet sees the setting as of this call.
@@ -64,7 +65,6 @@ Public Class cLocation
                                         "ORDER BY fldLocationID"
             End If
 
-            Dim cndb As SqlCeCommand
             cndb = cnn.CreateCommand
             cndb.CommandText = szSQL
             cndb.CommandType = CommandType.Text
@@ -78,9 +78,9 @@ Public Class cLocation
                 End If
             End If
         Catch ex As Exception
-            ' Every failure is reported as 0, and szErrorMessage is left untouched, so callers
-            ' cannot tell an error from an empty table.
+            ' Every failure is reported as 0, with the error text placed in szErrorMessage.
             nID = 0
+            szErrorMessage = ex.Message
         Finally
             ' The reader is Nothing if the command failed before ExecuteReader, hence the check.
             If Not rdr Is Nothing Then
@@ -90,6 +90,7 @@ Public Class cLocation
                 End If
             End If
             rdr = Nothing
+            If Not cndb Is Nothing Then cndb.Dispose()
         End Try
         Return nID
     End Function
@@ -133,6 +134,7 @@ Public Class cLocation
         Dim rdr As SqlCeDataReader
         Dim szSQL As String
         Dim bOK As Boolean
+        Dim cndb As SqlCeCommand
 
         bOK = False
         Try
@@ -177,7 +179,6 @@ Public Class cLocation
             szSQL = "SELECT * FROM tblLocation " & _
                                     "ORDER BY fldLocationID"
 
-            Dim cndb As SqlCeCommand
             cndb = cnn.CreateCommand
             cndb.CommandText = szSQL
             cndb.CommandType = CommandType.Text
@@ -211,6 +212,7 @@ Public Class cLocation
                 End If
             End If
             rdr = Nothing
+            If Not cndb Is Nothing Then cndb.Dispose()
         End Try
         Return bOK
     End Function
@@ -221,6 +223,7 @@ Public Class cLocation
         Dim rdr As SqlCeDataReader
         Dim nID As Integer
         Dim szSQL As String
+        Dim cndb As SqlCeCommand
         Try
             ' Acknowledgements are always filtered by the current database; the IgnoreDatabase
             ' setting is not consulted here.
@@ -228,7 +231,6 @@ Public Class cLocation
                                          "WHERE fldDatabase = '" & Replace(gszDatabaseConnection, "'", "''") & "' " & _
                                          "ORDER BY fldPalletAcknowledgementID"
 
-            Dim cndb As SqlCeCommand
             cndb = cnn.CreateCommand
             cndb.CommandText = szSQL
             cndb.CommandType = CommandType.Text
@@ -242,6 +244,7 @@ Public Class cLocation
             End If
         Catch ex As Exception
             nID = 0
+            szErrorMessage = ex.Message
         Finally
             If Not rdr Is Nothing Then
                 If rdr.IsClosed = False Then
@@ -250,6 +253,7 @@ Public Class cLocation
                 End If
             End If
             rdr = Nothing
+            If Not cndb Is Nothing Then cndb.Dispose()
         End Try
         Return nID
 
@@ -369,8 +373,7 @@ Public Class cLocation
             cmd.CommandType = CommandType.Text
             cmd.CommandText = szSQL
             rdr = cmd.ExecuteReader(CommandBehavior.Default)
-            ' If no row matches, the fields keep their earlier values and the function still
-            ' returns True. Callers cannot tell "not found" from "found".
+            ' If no row matches, the ID is cleared and the function returns False.
             If rdr.Read Then
                 ' The identity column cannot be NULL, so it is read without a DBNull check.
                 mnLocationID = rdr.Item("fldLocationID")
@@ -432,10 +435,13 @@ Public Class cLocation
                     mszDatabase = ""
                 End If
 
+                pvteOpenRecord = True
+            Else
+                mnLocationID = 0
+                szErrorMessage = "cLocation.pvteOpenRecord: record not found"
             End If
             ' The reader is closed before the command is disposed in Finally.
             rdr.Close()
-            pvteOpenRecord = True
         Catch SqlCeExcept As SqlCeException
             RadSqlHelper.GetSqlError(SqlCeExcept, szErrorMessage)
         Catch ex As Exception
