@@ -644,9 +644,9 @@ Public Class cLocationSettings
 
 #Region "Default values"
     ''' <summary>
-    ''' Nothing until OpenRecord resets these to empty strings.
+    ''' Start empty, and OpenRecord resets them to empty strings.
     ''' </summary>
-    Private mszDefaultHeight As String
+    Private mszDefaultHeight As String = ""
     ''' <summary>
     ''' stores the default values for the height
     ''' </summary>
@@ -661,7 +661,7 @@ Public Class cLocationSettings
         End Set
     End Property
 
-    Private mszDefaultColumn As String
+    Private mszDefaultColumn As String = ""
     ''' <summary>
     ''' stores the default values for the Column
     ''' </summary>
@@ -676,7 +676,7 @@ Public Class cLocationSettings
         End Set
     End Property
 
-    Private mszDefaultRow As String
+    Private mszDefaultRow As String = ""
     ''' <summary>
     ''' stores the default values for the Row
     ''' </summary>
@@ -691,7 +691,7 @@ Public Class cLocationSettings
         End Set
     End Property
 
-    Private mszDefaultRoom As String
+    Private mszDefaultRoom As String = ""
     ''' <summary>
     ''' stores the default values for the Room
     ''' </summary>
@@ -706,7 +706,7 @@ Public Class cLocationSettings
         End Set
     End Property
 
-    Private mszDefaultStore As String
+    Private mszDefaultStore As String = ""
     ''' <summary>
     ''' stores the default values for the store
     ''' </summary>
