@@ -65,7 +65,7 @@ Public Class cScanControlIntermec700
     End Sub
 
     Public Sub Dispose() Implements cScanControl.Dispose
-        bcr.Dispose()
+        If bcr IsNot Nothing Then bcr.Dispose()
     End Sub
 
     Private Sub bcr_BarcodeRead(ByVal sender As Object, ByVal bre As BarcodeReadEventArgs) Handles bcr.BarcodeRead
