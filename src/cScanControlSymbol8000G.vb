@@ -108,7 +108,8 @@ Public Class cScanControlSymbol8000G
         ' Continue if the Reader object was created successfully
         If MyReader Is Nothing And MyReaderData Is Nothing Then Return
 
-        ' Add event handler for ReadNotify event
+        ' Add event handler for ReadNotify event (detach first so only one instance stays attached)
+        RemoveHandler MyReader.ReadNotify, MyReadNotifyHandler
         AddHandler MyReader.ReadNotify, MyReadNotifyHandler
 
         ' Read the barcode
@@ -138,18 +139,18 @@ Public Class cScanControlSymbol8000G
     ' Event Handler (ReadNotify).  Signals when Read is complete
     Private Sub MyReader_ReadNotify(ByVal o As Object, ByVal e As System.EventArgs)
 
-        ' If the next data is missing or not SUCCESS, the method returns before StartRead, so no
-        ' further read is requested until StartRead runs again.
+        ' If the next data is missing or not SUCCESS, the method requests the next read and
+        ' returns without raising OnScan.
         Dim readerData As Symbol.Generic.ReaderData
 
         ' Get the next ReaderData
         readerData = MyReader.GetNextReaderData()
 
         ' Continue if the ReaderData object is valid
-        If (readerData Is Nothing) Then Return
+        If (readerData Is Nothing) Then StartRead() : Return
 
         ' Check the ReaderData result.  Continue if operation was successful
-        If readerData.Result <> Symbol.Results.SUCCESS Then Return
+        If readerData.Result <> Symbol.Results.SUCCESS Then StartRead() : Return
 
         ' Pass on the barcode read
         RaiseEvent OnScan(readerData.Text)
