@@ -475,7 +475,8 @@ Public Class MainMenu
         Dim ftFont As New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Bold)
 
         For Each oTab As TabPage In tabRF.TabPages
-            For Each ctlTab As Windows.Forms.Control In oTab.Controls
+            Do While oTab.Controls.Count > 0
+                Dim ctlTab As Windows.Forms.Control = oTab.Controls(0)
                 oTab.Controls.Remove(ctlTab)
                 Select Case ctlTab.Text
                     Case "Enquiry", "Locations", "Coolstore", "Loadouts", "Envelope"
@@ -483,7 +484,7 @@ Public Class MainMenu
                     Case "Messages", "Yard Bin Receipts", "Enquiry Lite"
                         clsCollControls.Add(ctlTab)
                 End Select
-            Next
+            Loop
         Next
 
         Me.Controls.Remove(tabRF)
