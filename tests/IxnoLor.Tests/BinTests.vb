@@ -67,7 +67,7 @@ Public Class BinTests
 
     <Fact>
     Public Sub YardBinReceiptsTwoDocketsAreSentOneFileEachAndPurged()
-        Using objDialogs As New cDialogs("Yes", "No")
+        Using objDialogs As New cDialogs("Yes", "No", "OK", "OK", "Yes", "Yes")
             Dim frmMenu As MainMenu = pvteLogOnManager(objDialogs)
             pvteTransfers(frmMenu, "btnBinReciepts")
             Dim frm As GarnevikBinReceipts = CType(TestSetup.Control(Of Form)(frmMenu, "mfrmBinReciepts"), GarnevikBinReceipts)
@@ -88,9 +88,18 @@ Public Class BinTests
             Assert.Equal(3, TestSetup.CountRows("tblGarnevikBinReceiptsBin"))
             Assert.Equal(1, TestSetup.CountRows("tblGarnevikBinReceiptsBin b JOIN tblGarnevikBinReceipts d ON d.fldGarnevikBinReceiptsID = b.fldDocketID WHERE d.fldDocketNumber = '00005678' AND d.fldYard = '0077'"))
 
-            ' View, then Process: one file per docket, then the local dockets are gone.
+            ' View: two deletes in a row on the first docket take its two bins, one each.
             TestSetup.Control(Of Button)(frm, "btnBinList").PerformClick()
             Application.DoEvents()
+            For nBin As Integer = 1 To 2
+                TestSetup.Control(Of Button)(frm, "btnBinListDelete").PerformClick()
+                Application.DoEvents()
+            Next
+            Assert.Equal(1, TestSetup.CountRows("tblGarnevikBinReceiptsBin"))
+            Assert.Equal({"Are you sure you want to delete this bin?", "Are you sure you want to delete this bin?"}, objDialogs.Messages.Skip(1))
+            objDialogs.Messages.RemoveRange(1, 2)
+
+            ' Process: one file per docket, then the local dockets are gone.
             pvteViewAndProcessTwoDockets(frm, "0077000003")
             Assert.Equal(0, TestSetup.CountRows("tblGarnevikBinReceipts"))
             Assert.Equal("KIWI2", BeginEnd.gszDatabaseConnection)
@@ -168,6 +177,16 @@ Public Class BinTests
                 "ITM" & ChrW(166) & szBin1 & vbLf & "ITM" & ChrW(166) & szBin2 & vbLf, szFile)
             Assert.Equal("KIWI2", BeginEnd.gszDatabaseConnection)
             Assert.Equal(2, objDialogs.Messages.Count)
+            Assert.Equal("Docket: " & szDocket & " sent to Kiwi Plus." & Chr(13) & "Do you wish to do another Bin transfer?", objDialogs.Messages(1))
+
+            ' Gone out of coverage, the form opens again on the sites that the online open kept.
+            frm.CloseForm()
+            Environment.SetEnvironmentVariable("IXNOLOR_RF_ADAPTER", "none")
+            objDialogs.Messages.Clear()
+            pvteTransfers(frmMenu, szButton)
+            frm = TestSetup.Control(Of BinTransfer)(frmMenu, "mfrmBinTransfers")
+            Assert.True(frm.Visible, objDialogs.Text)
+            Assert.Equal(TestSetup.CountRows(If(szType = "FLD", "tblBinSites", "tblBinPackhouses")), TestSetup.Control(Of ComboBox)(frm, "cmbFrom").Items.Count)
         End Using
     End Sub
 

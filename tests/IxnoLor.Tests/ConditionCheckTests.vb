@@ -24,6 +24,9 @@ Public Class ConditionCheckTests
             ScanSource(frm, "00033001")
             Assert.Equal("33 1 HW CO 2025-W16 TE", TestSetup.Control(Of Label)(frm, "lblSourcePalletInfo").Text)
             TestSetup.Control(Of Button)(frm, "btnSourceNext").PerformClick()
+            ' A scan on the Defects tab is ignored.
+            TestSetup.Invoke(frm, "ProcessScan", "00033002")
+            Assert.Equal(1, TestSetup.Control(Of TabControl)(frm, "TabControl1").SelectedIndex)
             AddDefect(frm, "Puncture", "2")
             TestSetup.Control(Of Button)(frm, "btnDefectNext").PerformClick()
             AnswerPins(objDialogs, "4321")

@@ -127,6 +127,21 @@ Public Class LocationTests
             ' The auto send stopped while the form was open is running again.
             Threading.Thread.Sleep(500)
             Assert.NotNull(BeginEnd.gobjTimer)
+
+            ' Saved in custom mode, the main mode not in use is stored as NONE.
+            TestSetup.Control(Of MenuItem)(frmMenu, "MenuItem2").PerformClick()
+            TestSetup.Control(Of CheckBox)(frmSettings, "chkCustomMode").Checked = True
+            TestSetup.Control(Of Button)(frmSettings, "btnSave").PerformClick()
+            Application.DoEvents()
+            objSettings.OpenRecord(RadSqlHelper.GetPermanentMemoryPath(), "")
+            Assert.Equal(cLocationSettings.eLocationMode.SCAN_MODE_NONE, objSettings.LocationMode)
+
+            ' Closed by its close box, the form opens again.
+            TestSetup.Control(Of MenuItem)(frmMenu, "MenuItem2").PerformClick()
+            frmSettings.Close()
+            TestSetup.Control(Of MenuItem)(frmMenu, "MenuItem2").PerformClick()
+            Application.DoEvents()
+            Assert.True(frmSettings.Visible, objDialogs.Text)
         End Using
     End Sub
 
