@@ -2,7 +2,7 @@
 ' A device stand-in that changes nothing on the machine: the volume is kept in this process only
 ' (GetVolume gives back what SetVolume was given; full volume at the start), PlaySound plays
 ' nothing, and SetLocalDateTime leaves the machine's clock as it is.
-' Only the members that MainMenu.vb, RadSqlHelper.vb and RFIDLocations.5.vb use are here.
+' Only the members that MainMenu.vb, RadSqlHelper.vb and RFIDLocations.TransactionsAndQueries.vb use are here.
 
 Namespace OpenNETCF.WinAPI
 
