@@ -480,7 +480,7 @@ Public Class CoolstoreLoadPlan
     'Handle pallet scan
     Private Sub txtPalletScan_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtPalletScan.KeyDown
         ' Key value 13 is carriage return, the same as Keys.Enter.
-        If e.KeyValue = 13 Or e.KeyValue = Keys.Enter Then
+        If e.KeyValue = Keys.Enter Then
             'Process scan
             mszScan = txtPalletScan.Text
             Me.UpdateUi(Nothing, Nothing)

@@ -235,14 +235,14 @@ Public Class XSenseRFID
     End Sub
 
     Private Sub txtPalletNumber_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtPalletNumber.KeyDown
-        ' Enter (key code 13) sends typed text down the same path as a scan.
-        If e.KeyCode = 13 Or e.KeyCode = 13 Then
+        ' Enter sends typed text down the same path as a scan.
+        If e.KeyCode = Keys.Enter Then
             pvteProcessScan(Me.txtPalletNumber.Text)
         End If
     End Sub
 
     Private Sub txtXSenseTag_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtXSenseTag.KeyDown
-        If e.KeyCode = 13 Or e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             pvteProcessScan(Me.txtXSenseTag.Text)
         End If
     End Sub

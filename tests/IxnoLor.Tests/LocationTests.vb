@@ -5,7 +5,7 @@ Imports IxnoLor
 Imports Xunit
 
 ''' <summary>
-''' Locations (issue 6): entry and send from the Location form, the batch sender's rules, Location
+''' Locations: entry and send from the Location form, the batch sender's rules, Location
 ''' Settings, the purge utility and CS Load Map, against the stand-in server (KIWI1, manager).
 ''' </summary>
 Public Class LocationTests
