@@ -89,12 +89,12 @@ Public Class BinTransfer
                 If gwebKiwi.GetMasterdata(gszUserName, gszDatabaseConnection, mdstMasterdata, mnTransferType, szErrorMessage) Then
                     If Not pvtePurgeBinSitesOrBinPackhouses(szErrorMessage) Then       ' We need to clear out the Sites as these could change and field officers add sites if they want
                         cErrorHandler.ApplicationErrorHandler("BinTransfer", "pvtePurgeBinSites", szErrorMessage, True)
-                        pvteUnSetupScanner()
+                        CloseForm()
                         Exit Sub
                     End If
                     If Not pvteSaveBinSitesDataToSQLCE(mdstMasterdata, gcnn, szErrorMessage) Then        ' Do we have to update the masterdata in the SQL
                         cErrorHandler.ApplicationErrorHandler("BinTransfer", "pvteSaveBinSitesDataToSQLCE", szErrorMessage, True)
-                        pvteUnSetupScanner()
+                        CloseForm()
                         Exit Sub
                     End If
                 Else
@@ -108,7 +108,7 @@ Public Class BinTransfer
                 If pvteDoWeHaveMasterdata(szErrorMessage) Then
                     If Not pvteGetMasterdataFromSQLCE(mdstMasterdata, gcnn, szErrorMessage) Then
                         cErrorHandler.ApplicationErrorHandler("BinTransfer", "pvteGetMasterdataFromSQLCE", szErrorMessage, True)
-                        pvteUnSetupScanner()
+                        CloseForm()
                         Exit Sub
                     End If
                 Else
