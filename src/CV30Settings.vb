@@ -242,27 +242,13 @@ Public Class CV30Settings
     ''' </summary>
     Private Function SaveRecord(ByRef szErrorMessage As String) As Boolean
         Try
-            ' Validation runs on the form as entered, before the inactive set is reset below.
+            ' Validation runs on the form as entered, before the inactive set is stored as NONE
+            ' below.
             If pvteFormIsValid(szErrorMessage) = False Then : Return False : End If
 
             ' Only one set is saved as active. Custom mode stores NONE for the main mode and
-            ' SaveOn. Otherwise the custom pallet and bin pairs are stored as NONE.
-            If Me.CustomMode = True Then
-                ' These writes go through the combo-backed setters. A value not among its items
-                ' leaves the current selection in place, so the record below is given NONE
-                ' directly for the inactive set.
-                Me.LocationMode = cLocationSettings.eLocationMode.SCAN_MODE_NONE
-                Me.SaveOnField = cLocationSettings.eSaveOn.eTI_NONE
-
-            Else
-                Me.CustomPalletMode = cLocationSettings.eLocationMode.SCAN_MODE_NONE
-                Me.CustomPalletSaveOn = cLocationSettings.eSaveOn.eTI_NONE
-
-
-                Me.CustomBinMode = cLocationSettings.eLocationMode.SCAN_MODE_NONE
-                Me.CustomBinSaveOn = cLocationSettings.eSaveOn.eTI_NONE
-
-            End If
+            ' SaveOn. Otherwise the custom pallet and bin pairs are stored as NONE. The combos
+            ' hold no NONE item, so the record below is given NONE directly for the inactive set.
 
 
             Dim objSettings As New cLocationSettings

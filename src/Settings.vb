@@ -358,18 +358,8 @@ Public Class Settings
                 Return False
             End If
 
-            ' The pair not in use is passed to its setters as NONE before copying. A setter
-            ' changes its combo only when an item carries that value, so the record below is
-            ' given NONE directly for the pair not in use.
-            If CustomMode() Then
-                LocationMode = cLocationSettings.eLocationMode.SCAN_MODE_NONE
-                SaveOnField = cLocationSettings.eSaveOn.eTI_NONE
-            Else
-                CustomPalletMode = cLocationSettings.eLocationMode.SCAN_MODE_NONE
-                CustomPalletSaveOn = cLocationSettings.eSaveOn.eTI_NONE
-                CustomBinMode = cLocationSettings.eLocationMode.SCAN_MODE_NONE
-                CustomBinSaveOn = cLocationSettings.eSaveOn.eTI_NONE
-            End If
+            ' The pair not in use is stored as NONE. The combos hold no NONE item, so the record
+            ' below is given NONE directly for that pair.
 
 
             Dim cobjSetting As cLocationSettings
