@@ -136,7 +136,7 @@ Public Class KiwiUser
         " AND fldDatabaseID = " & nDatabaseID.ToString)
         OpenRecord = pvteOpenRecord(cnn, szSQL.ToString, szErrorMessage, _
             New SqlCeParameter("@Username", szLogonName & ""), _
-            New SqlCeParameter("@Password", szPassword & ""))
+            New SqlCeParameter("@Password", pvteHashPassword(szLogonName, szPassword)))
     End Function
     Public Function OpenRecord(ByRef cnn As SqlCeConnection, ByVal nId As Integer, ByRef szErrorMessage As String) As Boolean
         Dim szSQL As New StringBuilder
@@ -178,7 +178,7 @@ Public Class KiwiUser
             cmd.CommandText = szSQL.ToString
             cmd.CommandType = CommandType.Text
             cmd.Parameters.Add(New SqlCeParameter("@Username", Me.mszUsername & ""))
-            cmd.Parameters.Add(New SqlCeParameter("@Password", Me.mszPassword & ""))
+            cmd.Parameters.Add(New SqlCeParameter("@Password", pvteHashPassword(Me.mszUsername, Me.mszPassword)))
             cmd.ExecuteNonQuery()
             Return True
 
@@ -193,6 +193,19 @@ Public Class KiwiUser
             If cmd IsNot Nothing Then cmd.Dispose()
             cmd = Nothing
         End Try
+    End Function
+
+    ''' <summary>
+    ''' The password is kept and compared only as a PBKDF2 hash salted with the user name, so the
+    ''' local database never holds it in clear text.
+    ''' </summary>
+    Private Shared Function pvteHashPassword(ByVal szUsername As String, ByVal szPassword As String) As String
+        Using objSha As System.Security.Cryptography.SHA256 = System.Security.Cryptography.SHA256.Create()
+            Dim bytSalt() As Byte = objSha.ComputeHash(Encoding.UTF8.GetBytes(szUsername & ""))
+            Using objHash As New System.Security.Cryptography.Rfc2898DeriveBytes(szPassword & "", bytSalt, 10000)
+                Return Convert.ToBase64String(objHash.GetBytes(32))
+            End Using
+        End Using
     End Function
 
 End Class

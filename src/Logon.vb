@@ -31,7 +31,8 @@ Partial Public Class Logon
         gszUserName = ""
         gszDatabaseConnection = ""
 
-        If lstConnections.Items.Count > 0 Then
+        ' The first database is taken only when the remembered one is not in the list.
+        If lstConnections.Items.Count > 0 AndAlso lstConnections.SelectedIndex < 0 Then
             lstConnections.SelectedIndex = 0
         End If
 

@@ -87,8 +87,13 @@ Public Class OnlineTests
         Assert.Equal(bMelnotia, TestSetup.Control(Of Button)(frmMenu, "btnRFIDLocations").Enabled)
         Assert.Equal(2, TestSetup.CountRows("tblKiwiDatabase"))
         Assert.Equal(1, TestSetup.CountRows("tblKiwiUser WHERE fldUserName = '" & szUser & "'"))
+        Assert.Equal(0, TestSetup.CountRows("tblKiwiUser WHERE fldPassword = '" & szPassword & "'"))
         Assert.Equal(0, TestSetup.CountRows("tblRow"))
         TestSetup.Control(Of MenuItem)(frmMenu, "MenuItem10").PerformClick()
+
+        ' The next start offers the database logged on to last.
+        TestSetup.CloseAllForms()
+        Assert.Equal(nDatabase, TestSetup.Control(Of ListBox)(TestSetup.StartProgram(), "lstConnections").SelectedIndex)
     End Sub
 
     <Fact>
