@@ -27,9 +27,13 @@ Public Class CV30PalletEnquiry
 
         ElseIf BeginEnd.gobjSetting.IsCV31 Then
 
-            ' The tab control grows by 30 after the resize, on top of its designer height of 192.
-            RadSqlHelper.ResizeScreenForCV31(Me, False, 322, 250, True)
-            tabPallet.Size = New Size(tabPallet.Size.Width, tabPallet.Size.Height + 30)
+            ' The tab control grows by 30 after the resize, on top of its designer height of 192,
+            ' once per form instance: MainMenu keeps the hidden form and opens it again.
+            If Not mbHasBeenResized Then
+                RadSqlHelper.ResizeScreenForCV31(Me, False, 322, 250, True)
+                tabPallet.Size = New Size(tabPallet.Size.Width, tabPallet.Size.Height + 30)
+                mbHasBeenResized = True
+            End If
         Else
             myMainMenu = New System.Windows.Forms.MainMenu()
             Me.Menu = myMainMenu
@@ -585,12 +589,14 @@ Public Class CV30PalletEnquiry
             If Not BeginEnd.gwebKiwi.GetLastTenTransactions(BeginEnd.gszUserName, BeginEnd.gszDatabaseConnection, Me.txtPallet.Text, mdatLastTransactions, szErrorMessage) Then
                 pvteGetLastTenTransactions = False
             Else
-                ' The grid is rebound only when rows come back. An empty result leaves the grid's
-                ' current binding in place.
+                ' The grid is rebound only when rows come back. An empty result unbinds it, so the
+                ' previous pallet's movements are not shown.
                 If mdatLastTransactions.Tables("LastTenTransactions").Rows.Count > 0 Then
 
                     datLastTransactions.DataSource = mdatLastTransactions.Tables("LastTenTransactions")
                     datLastTransactions.Refresh()
+                Else
+                    datLastTransactions.DataSource = Nothing
                 End If
                 pvteGetLastTenTransactions = True
             End If
@@ -677,8 +683,8 @@ Public Class CV30PalletEnquiry
                         Try
                             If .Item("isseeka") = "true" Then
                                 ' This replaces the Material value set above with lo_priority and
-                                ' moves its label. Nothing here restores Label5, lblMaterial or
-                                ' the maturity labels for later pallets.
+                                ' moves its label. Any other pallet gets the designer's Material
+                                ' caption and layout back, with the maturity labels hidden.
                                 Label5.Text = "LO Priority:"
                                 Label5.Size = New Size(60, 16)
                                 lblMaterial.Size = New Size(16, 16)
@@ -687,6 +693,13 @@ Public Class CV30PalletEnquiry
                                 Label24.Visible = True
                                 lblmatInd.Visible = True
                                 lblmatInd.Text = CType(.Item("maturity"), String)
+                            Else
+                                Label5.Text = "Material"
+                                Label5.Size = New Size(48, 16)
+                                lblMaterial.Size = New Size(64, 20)
+                                lblMaterial.Location = New System.Drawing.Point(50, 24)
+                                Label24.Visible = False
+                                lblmatInd.Visible = False
                             End If
                         Catch ex As Exception
                         End Try

@@ -574,8 +574,9 @@ Public Class PalletEnquiry
                 Me.RPK = ""
             End If
             ' For these pallets the Material slot is reused: its caption becomes LO Priority and
-            ' it shows lo_priority, with maturity shown beside it. Errors are swallowed, so a
-            ' missing lo_priority or maturity column leaves this block part done.
+            ' it shows lo_priority, with maturity shown beside it; any other pallet gets the
+            ' Material caption and layout back. Errors are swallowed, so a missing lo_priority or
+            ' maturity column leaves this block part done.
             If tblPallet.Columns.Contains("isseeka") Then
                 Try
                     If rowPallet.Item("isseeka") = "true" Then
@@ -588,6 +589,13 @@ Public Class PalletEnquiry
                         Label24.Visible = True
                         lblmatInd.Visible = True
                         lblmatInd.Text = CType(rowPallet.Item("maturity"), String)
+                    Else
+                        Label5.Text = "Material"
+                        Label5.Size = New Size(48, 16)
+                        lblMaterial.Size = New Size(56, 16)
+                        lblMaterial.Location = New Point(56, 32)
+                        Label24.Visible = False
+                        lblmatInd.Visible = False
                     End If
                 Catch ex As Exception
 
@@ -681,7 +689,8 @@ Public Class PalletEnquiry
 
         pvteUnSetupScanner()
 
-        If gobjSetting.UserTimeout Then
+        ' Opened with a pallet number, the form has no timer: its caller keeps the timeout.
+        If gobjSetting.UserTimeout AndAlso mtmrUserTimeout IsNot Nothing Then
             mtmrUserTimeout.Enabled = True
         End If
 

@@ -83,7 +83,7 @@ Partial Public Class WinCEPalletEnquiry
         '*******************************************
         pvteBeginProcess()
         '*******************************************
-        If BeginEnd.gobjSetting.IsCV31 = True Then
+        If BeginEnd.gobjSetting.IsCV31 AndAlso mbHasBeenResized = False Then
             RadSqlHelper.ResizeScreenForCV31(Me, True, 0, 0, False)
             tabPallet.Size = New System.Drawing.Size(tabPallet.Size.Width, tabPallet.Size.Height + 40)
             mbHasBeenResized = True
@@ -555,9 +555,9 @@ Partial Public Class WinCEPalletEnquiry
 
 
                 ' When the flag is "true", the Material caption and label are reused for the LO
-                ' priority, and Mat Ind shows maturity. Nothing in this form restores the caption,
-                ' size or position set here. Failures inside are swallowed, so a missing
-                ' lo_priority or maturity column leaves the change half done.
+                ' priority, and Mat Ind shows maturity; otherwise the designer's caption, size and
+                ' position come back. Failures inside are swallowed, so a missing lo_priority or
+                ' maturity column leaves the change half done.
                 If tblPallet.Columns.Contains("isseeka") Then
                     Try
                         If rowPallet("isseeka") = "true" Then
@@ -569,6 +569,13 @@ Partial Public Class WinCEPalletEnquiry
                             Label24.Visible = True
                             lblmatInd.Visible = True
                             lblmatInd.Text = CStr(rowPallet("maturity"))
+                        Else
+                            Label5.Text = "Material"
+                            Label5.Size = New Size(48, 16)
+                            lblMaterial.Size = New Size(56, 16)
+                            lblMaterial.Location = New System.Drawing.Point(56, 32)
+                            Label24.Visible = False
+                            lblmatInd.Visible = False
                         End If
                     Catch ex As Exception
 
@@ -674,7 +681,8 @@ Partial Public Class WinCEPalletEnquiry
         pvteUnSetupScanner()
 
         'start the timer for the user timeout
-        If BeginEnd.gobjSetting.UserTimeout = True Then mtmrUserTimeout.Enabled = True
+        ' Opened with a pallet number, the form has no timer: its caller keeps the timeout.
+        If BeginEnd.gobjSetting.UserTimeout = True AndAlso mtmrUserTimeout IsNot Nothing Then mtmrUserTimeout.Enabled = True
 
         'closing this form means we want to close all modal forms
         'so we generate the form close event

@@ -101,11 +101,29 @@ Public Class PalletEnquiryTests
             TestSetup.Invoke(frm, "txtPallet_KeyDown", txt, New KeyEventArgs(Keys.Enter))
             Assert.Equal("Unable to retrieve pallet '99999999' details. Please enter a valid pallet.", objDialogs.Text)
             Assert.Equal("", TestSetup.Control(Of Label)(frm, "lblRow").Text)
+
+            ' A pallet with no movements shows none of the previous pallet's.
+            TestSetup.Control(Of TabControl)(frm, "tabPallet").SelectedIndex = 0
+            txt.Text = "00033001"
+            TestSetup.Invoke(frm, "txtPallet_KeyDown", txt, New KeyEventArgs(Keys.Enter))
+            TestSetup.Control(Of TabControl)(frm, "tabPallet").SelectedIndex = 2
+            Assert.Null(TestSetup.Control(Of DataGrid)(frm, "datLastTransactions").DataSource)
+
+            ' On a CV31 the hidden form, opened again, keeps the size of its first CV31 open.
+            BeginEnd.gobjSetting.IsCV31 = True
+            Dim nHeights As New List(Of Integer)
+            For nOpen As Integer = 1 To 2
+                frm.Close()
+                TestSetup.Control(Of Button)(frmMenu, "cmdPalletEnquiry").PerformClick()
+                nHeights.Add(TestSetup.Control(Of TabControl)(frm, "tabPallet").Height)
+            Next
+            Assert.Equal(nHeights(0), nHeights(1))
         End Using
     End Sub
 
     ' Repack On/Off's "Pallet Enq" opens the enquiry (the WinCE one on Windows CE) with the
-    ' repack's pallet; closing it brings the repack form back.
+    ' repack's pallet; closing it brings the repack form back, with the user timeout on, and on a
+    ' CV31 the enquiry opened again keeps its size.
     <Theory>
     <InlineData("cmdRepackOn", GetType(RepackReplace), False)>
     <InlineData("cmdRepackOn", GetType(RepackReplace), True)>
@@ -114,6 +132,8 @@ Public Class PalletEnquiryTests
         Using objDialogs As New cDialogs()
             Dim frmMenu As MainMenu = pvteLogOn(objDialogs, "manager", "kiwi123", 0)
             BeginEnd.gobjSetting.IsWinCE = bWinCE
+            BeginEnd.gobjSetting.IsCV31 = bWinCE
+            BeginEnd.gobjSetting.UserTimeout = "True"
             TestSetup.Control(Of Button)(frmMenu, szButton).PerformClick()
             Dim frmRepack As Form = Application.OpenForms.Cast(Of Form)().Last(Function(f) f.GetType() Is objRepackType)
             TestSetup.Control(Of TextBox)(frmRepack, "txtPalletNumber").Text = "31002"
@@ -128,6 +148,10 @@ Public Class PalletEnquiryTests
             Assert.False(frm.Visible)
             Assert.True(frmRepack.Visible)
             Assert.Equal("", objDialogs.Text)
+
+            Dim nHeight As Integer = TestSetup.Control(Of TabControl)(frm, "tabPallet").Height
+            TestSetup.Control(Of Button)(frmRepack, "btnPalletEnquiry").PerformClick()
+            Assert.Equal(nHeight, TestSetup.Control(Of TabControl)(frm, "tabPallet").Height)
         End Using
     End Sub
 
