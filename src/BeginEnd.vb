@@ -252,7 +252,9 @@ Module BeginEnd
   Public Sub SetupTheTimer()
 
     If CBool(gobjSetting.UseWindowsTimer) Then
-      SetupUpWindowsTimer()
+      ' This thread ends at once and runs no message loop, so the forms timer is made on the
+      ' splash screen's thread, whose loop runs for the whole program.
+      gobjSplash.Invoke(New EventHandler(AddressOf SetupUpWindowsTimer))
     Else
       gobjTimer = New RadTimer()
       Dim tmr As System.Threading.Timer

@@ -105,12 +105,17 @@ Public Class CoolstoreLoadPlan
     'Receive event from global class and take appropriate action
     Private Sub pvteGlobalEventOccured(ByVal MessageClass As cObjectEvents.eMessageClass, ByVal MessageType As cObjectEvents.eMessageType, ByVal args As Object)
         'Parameter list (Event Type,Message Name,Message Arguments sent by event)
+        ' Sends and connection changes are raised on background threads; the controls are changed
+        ' on the form's own thread.
+        If Me.InvokeRequired Then
+            Me.Invoke(New cObjectEvents.evtSendMessageEventHandler(AddressOf pvteGlobalEventOccured), New Object() {MessageClass, MessageType, args})
+            Exit Sub
+        End If
 
         Select Case MessageClass
             Case cObjectEvents.eMessageClass.RFSend
                 If MessageType = cObjectEvents.eMessageType.Completed Then
-                    ' The send event may arrive off the UI thread, so the counter refresh is
-                    ' marshalled through Invoke.
+                    ' The counter refresh goes through Invoke like the rest of this handler.
                     cmdSend.Invoke(New System.EventHandler(AddressOf pvteUpdateUi))
                 End If
                 If MessageType = cObjectEvents.eMessageType.ErrorHasOccured Then
@@ -528,10 +533,11 @@ Public Class CoolstoreLoadPlan
                 End If
             Next
             gobjEvents.SendMessage(cObjectEvents.eMessageClass.RFSend, cObjectEvents.eMessageType.Completed, Nothing)
-            BeginEnd.SetupTimer()
         Catch ex As Exception
             MsgBox("cmdSend_Click :" & ex.Message)
         Finally
+            ' The auto send stopped above runs again also when nothing was pending or the send failed.
+            BeginEnd.SetupTimer()
             Cursor.Current = Cursors.Default
             ' Re-enabled whatever count remains. The counter text refreshes when the Completed
             ' event sent after the loop arrives.

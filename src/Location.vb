@@ -1612,6 +1612,12 @@ Public Class Location
     Private Sub pvteGlobalEventOccured(ByVal MessageClass As cObjectEvents.eMessageClass, _
                                                ByVal MessageType As cObjectEvents.eMessageType, _
                                                ByVal args As Object)
+        ' Sends, signal and connection changes are raised on background threads; the controls are
+        ' changed on the form's own thread.
+        If Me.InvokeRequired Then
+            Me.Invoke(New cObjectEvents.evtSendMessageEventHandler(AddressOf pvteGlobalEventOccured), New Object() {MessageClass, MessageType, args})
+            Exit Sub
+        End If
         Select Case MessageClass
             Case cObjectEvents.eMessageClass.RFSignalStrengthGood
                 pnlStatus.BackColor = Color.Transparent
@@ -1996,11 +2002,12 @@ Public Class Location
             Next i
 
             gobjEvents.SendMessage(cObjectEvents.eMessageClass.RFSend, cObjectEvents.eMessageType.Completed, Nothing)
-            SetupTimer()
 
         Catch MyException As Exception
             MsgBox("Button1_Click :" & MyException.Message)
         Finally
+            ' The auto send runs again also when the send failed.
+            SetupTimer()
             Cursor.Current = Cursors.Default
             ' The button is enabled again even if the loop ended with an error.
             btnSendAll.Enabled = True

@@ -16,6 +16,7 @@ Partial Public Class SplashScreen
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        gobjSplash = Me
 
     End Sub
 

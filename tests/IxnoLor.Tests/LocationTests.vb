@@ -189,6 +189,33 @@ Public Class LocationTests
 
             Assert.Equal("0", TestSetup.Control(Of Button)(frmPlan, "cmdSend").Text)
             Assert.Equal("B,02,,", pvteServerLocation("00031019"))
+
+            ' Send pressed after the auto send has emptied the queue: the auto send runs on.
+            TestSetup.Invoke(frmPlan, "cmdSend_Click", Nothing, EventArgs.Empty)
+            Threading.Thread.Sleep(500)
+            Assert.NotNull(BeginEnd.gobjTimer)
+            BeginEnd.UnSetupTimer()
+
+            ' The auto send's status, raised on its own thread, reaches the status square.
+            Dim objError As Exception = Nothing
+            Dim thdSend As New Threading.Thread(Sub()
+                                                    Try
+                                                        BeginEnd.gobjEvents.SendMessage(cObjectEvents.eMessageClass.RFSend, cObjectEvents.eMessageType.Sent, Nothing)
+                                                    Catch ex As Exception
+                                                        objError = ex
+                                                    End Try
+                                                End Sub)
+            System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = True
+            Try
+                thdSend.Start()
+                Do While thdSend.IsAlive
+                    Application.DoEvents()
+                Loop
+            Finally
+                System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
+            End Try
+            Assert.Null(objError)
+            Assert.Equal(Drawing.Color.Green, TestSetup.Control(Of Panel)(frmPlan, "pnlStatus").BackColor)
         End Using
     End Sub
 
