@@ -891,6 +891,8 @@ Public Class MainMenu
                 Case eSite.eMelnotia
                     mfrmBinReciepts = New MelnotiaBinReceipts
                 Case eSite.eCaltarel
+                    ' No bin receipts form serves this site.
+                    Exit Sub
                 Case eSite.eGarnevik
                     mfrmBinReciepts = New GarnevikBinReceipts
                 Case Else
@@ -1396,6 +1398,10 @@ Public Class MainMenu
 
             If btnMessages.Enabled = True Then
                 If mobjMessageFromKiwiPlus Is Nothing Then mobjMessageFromKiwiPlus = New UDPListener(997)
+                ' OpenForm's handlers are still attached; they are taken off first so each is
+                ' attached once.
+                RemoveHandler mobjMessageFromKiwiPlus.RecievedData, AddressOf mobjMessageFromKiwiPlus_RecievedData
+                RemoveHandler mobjObjectEvents.evtSendMessage, AddressOf mobjObjectEvents_evtSendMessage
                 AddHandler mobjMessageFromKiwiPlus.RecievedData, AddressOf mobjMessageFromKiwiPlus_RecievedData
                 AddHandler mobjObjectEvents.evtSendMessage, AddressOf mobjObjectEvents_evtSendMessage
                 mobjMessageFromKiwiPlus.StartListening()

@@ -109,6 +109,18 @@ Public Class RFIDLocationTests
                                     End Sub)
     End Sub
 
+    ' Closed, the form gives the main menu its message handlers back once: a new message is
+    ' announced once.
+    <Fact>
+    Public Sub ClosingTheFormLeavesOneNewMessagePrompt()
+        pvteRun("btnRFIDLocations", Sub(frm, objDialogs)
+                                        frm.Close()
+                                        Application.DoEvents()
+                                        BeginEnd.gobjEvents.SendMessage(cObjectEvents.eMessageClass.UserMessagePrompt, cObjectEvents.eMessageType.Updated, True)
+                                        Assert.Equal("New Message(s) have arrived.", objDialogs.Text)
+                                    End Sub)
+    End Sub
+
     ' --- helpers ---
 
     ' Logs on as manager to KIWI1, opens the form from the RFID tab's button, runs the check, then
