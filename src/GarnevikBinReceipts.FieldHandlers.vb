@@ -390,12 +390,19 @@ Partial Public Class GarnevikBinReceipts
 
     Private Sub txtBinPickedDateDay_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBinPickedDateDay.Validated
         ' CInt and New Date raise on non-numeric text or an impossible day for the month, e.g. 31
-        ' with month 4, and there is no handler in this method.
-        mdteBinDatePicked = New Date(CInt(txtBinPickedDateYear.Text), CInt(txtBinPickedDateMonth.Text), CInt(txtBinPickedDateDay.Text))
+        ' with month 4, while the user is still typing the date. The date is left as it was;
+        ' pvteSaveBin reads the boxes again and reports an invalid date.
+        Try
+            mdteBinDatePicked = New Date(CInt(txtBinPickedDateYear.Text), CInt(txtBinPickedDateMonth.Text), CInt(txtBinPickedDateDay.Text))
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub txtBinPickedDateMonth_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBinPickedDateMonth.Validated
-        mdteBinDatePicked = New Date(CInt(txtBinPickedDateYear.Text), CInt(txtBinPickedDateMonth.Text), CInt(txtBinPickedDateDay.Text))
+        Try
+            mdteBinDatePicked = New Date(CInt(txtBinPickedDateYear.Text), CInt(txtBinPickedDateMonth.Text), CInt(txtBinPickedDateDay.Text))
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Sub tabGarnevikBins_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabGarnevikBins.SelectedIndexChanged

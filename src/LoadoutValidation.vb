@@ -733,12 +733,17 @@ Public Class LoadoutValidation
     End Sub
 
     Private Sub txtEnvelope_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEnvelope.TextChanged
-        ' On a CV30 with RFID, 13 typed characters are fed through the same handling as a scanner
-        ' read.
+        ' On a CV30 with RFID, 13 typed characters are looked up as an envelope at once, without
+        ' Enter.
+        Dim szErrorMessage As String
         If BeginEnd.gobjSetting.IsCV30 And BeginEnd.gobjSetting.IsRFID Then
             If Me.txtEnvelope.Text.Length = 13 Then
-                mszScan = txtEnvelope.Text
-                pvteUpdateUi(Nothing, Nothing)
+                If pvteGetEnvelopeDetails(Me.Envelope, szErrorMessage) = False Then
+                    Call cErrorHandler.ApplicationErrorHandler("LoadoutValidation", "pvteGetEnvelopeDetails", szErrorMessage, True)
+                Else
+                    Me.txtPalletNumber.SelectAll()
+                    Me.txtPalletNumber.Focus()
+                End If
             End If
         End If
     End Sub

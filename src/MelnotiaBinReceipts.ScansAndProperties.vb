@@ -462,7 +462,7 @@ Partial Public Class MelnotiaBinReceipts
             With cmbPickCo
                 Dim lIndex As Integer
                 For lIndex = 0 To .Items.Count - 1
-                    If .Text = Value Then .SelectedIndex = lIndex : Exit For
+                    If .GetItemText(.Items(lIndex)) = Value Then .SelectedIndex = lIndex : Exit For
                 Next
             End With
         End Set
@@ -482,7 +482,7 @@ Partial Public Class MelnotiaBinReceipts
             With cmbTruckCo
                 Dim lIndex As Integer
                 For lIndex = 0 To .Items.Count - 1
-                    If .Text = Value Then .SelectedIndex = lIndex : Exit For
+                    If .GetItemText(.Items(lIndex)) = Value Then .SelectedIndex = lIndex : Exit For
                 Next
             End With
         End Set
@@ -505,7 +505,7 @@ Partial Public Class MelnotiaBinReceipts
             With cmbScreen4GrowMethod
                 Dim lIndex As Integer
                 For lIndex = 0 To .Items.Count - 1
-                    If .Text = Value Then .SelectedIndex = lIndex : Exit For
+                    If .GetItemText(.Items(lIndex)) = Value Then .SelectedIndex = lIndex : Exit For
                 Next
             End With
         End Set
@@ -525,7 +525,7 @@ Partial Public Class MelnotiaBinReceipts
             With cmbScreen4Variety
                 Dim lIndex As Integer
                 For lIndex = 0 To .Items.Count - 1
-                    If .Text = Value Then .SelectedIndex = lIndex : Exit For
+                    If .GetItemText(.Items(lIndex)) = Value Then .SelectedIndex = lIndex : Exit For
                 Next
             End With
         End Set
@@ -566,7 +566,7 @@ Partial Public Class MelnotiaBinReceipts
             With cmbBinType
                 Dim lIndex As Integer
                 For lIndex = 0 To .Items.Count - 1
-                    If .Text = Value Then .SelectedIndex = lIndex : Exit For
+                    If .GetItemText(.Items(lIndex)) = Value Then .SelectedIndex = lIndex : Exit For
                 Next
             End With
         End Set

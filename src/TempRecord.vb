@@ -664,9 +664,9 @@ Public Class TempRecord
 
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Dim szErrorMessage As String = String.Empty
-        ' Batch entries need exactly 8 characters, and anything else returns without a message.
+        ' Batch entries need exactly 8 digits, and anything else returns without a message.
         ' FormatPallet then takes the CInt path, so leading zeros are dropped before saving.
-        If Not PalletNumber.Length = 8 Then Return
+        If Not PalletNumber.Length = 8 OrElse Not Integer.TryParse(PalletNumber, Nothing) Then Return
         mszScan = PalletNumber
         Me.FormatPallet()
         If Not SavePallet(szErrorMessage) Then
@@ -707,8 +707,8 @@ Public Class TempRecord
         Dim szErrorMessage As String = String.Empty
         If e.KeyCode = Keys.Enter Then
             If Me.BatchMode Then
-                ' Same 8-character rule and leading-zero stripping as btnAdd_Click.
-                If Not PalletNumber.Length = 8 Then Return
+                ' Same 8-digit rule and leading-zero stripping as btnAdd_Click.
+                If Not PalletNumber.Length = 8 OrElse Not Integer.TryParse(PalletNumber, Nothing) Then Return
                 mszScan = PalletNumber
                 Me.FormatPallet()
                 If Not SavePallet(szErrorMessage) Then

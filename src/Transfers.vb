@@ -99,6 +99,8 @@ Public Class Transfers
 
 
         'lets remove and dispose the tabcontrol here
+        ' MainMenu keeps the hidden form, so on the next open this is done already.
+        If tabTransfers Is Nothing Then Exit Sub
         Dim otb As Windows.Forms.TabPage
         ' Controls are always taken from index 0 because Remove shrinks the collection. They are
         ' moved onto the form before the tab control is disposed, since disposing a control also

@@ -473,7 +473,7 @@ Public Class cLocation
                             ByRef szErrorMessage As String) As Boolean
         Dim szSQL As String
         szSQL = "SELECT * FROM tblLocation " & _
-                            "WHERE fldCode = '" & Replace(szCode, "'", "''") & "'"
+                            "WHERE fldItem = '" & Replace(szCode, "'", "''") & "'"
         OpenRecord = pvteOpenRecord(cnn, szSQL, szErrorMessage)
     End Function
 

@@ -300,6 +300,14 @@ Public Class BinTests
             pvteScan(frm, "LPAD")
             Assert.Equal("The Truck Company you have scanned is not valid. | The Pick Company you have scanned is not valid. | The Target Location you have scanned is not valid.", objDialogs.Text)
             Assert.Equal("TC01", TestSetup.Control(Of TextBox)(frm, "txtTruckCo").Text)
+
+            ' Leaving the pick date's boxes while the date does not exist yet (31 of April).
+            TestSetup.Control(Of TextBox)(frm, "txtBinPickedDateDay").Text = "31"
+            TestSetup.Control(Of TextBox)(frm, "txtBinPickedDateMonth").Text = "4"
+            TestSetup.Control(Of TextBox)(frm, "txtBinPickedDateYear").Text = "2026"
+            TestSetup.Invoke(frm, "txtBinPickedDateDay_Validated", Nothing, EventArgs.Empty)
+            TestSetup.Invoke(frm, "txtBinPickedDateMonth_Validated", Nothing, EventArgs.Empty)
+            Assert.True(frm.Visible)
         End Using
     End Sub
 

@@ -147,6 +147,14 @@ Public Class LoadoutTests
             pvteType(frm, "txtPalletNumber", "00081007", ChrW(13))
             Assert.Equal(CInt(enumResult.kError), TestSetup.Control(Of Integer)(frm, "mnResult"))
             Assert.Equal("2 1 1", pvteText(frm, "lblLoadedQty") & " " & pvteText(frm, "lblCheckedQty") & " " & pvteText(frm, "lblDifferenceQty"))
+
+            ' On a CV30 with RFID, 13 characters typed are looked up as an envelope at once.
+            BeginEnd.gobjSetting.IsCV30 = True
+            BeginEnd.gobjSetting.IsRFID = True
+            objDialogs.Messages.Clear()
+            TestSetup.Control(Of TextBox)(frm, "txtEnvelope").Text = "ENVELOP100201"
+            Assert.Equal("500101", pvteText(frm, "lblDeliveryRequest"))
+            Assert.Equal("", objDialogs.Text)
         End Using
     End Sub
 

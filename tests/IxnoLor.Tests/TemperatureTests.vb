@@ -98,7 +98,7 @@ Public Class TemperatureTests
         Dim frmMenu As MainMenu = LogOnManager()
         Using objDialogs As New cDialogs("Yes")
             Dim frm As TempRecord = OpenTempRecording(frmMenu, True)
-            For Each szPallet As String In {"00032003", "0003204", "00032004"}
+            For Each szPallet As String In {"00032003", "0003204", "0003204A", "00032004"}
                 TestSetup.Control(Of TextBox)(frm, "txtPalletNumber").Text = szPallet
                 TestSetup.Control(Of TextBox)(frm, "txtRow").Text = "B02"
                 TestSetup.Control(Of TextBox)(frm, "txtColumn").Text = "1"
@@ -106,7 +106,7 @@ Public Class TemperatureTests
                 TestSetup.Control(Of TextBox)(frm, "txtTemp").Text = "0.9"
                 TestSetup.Control(Of Button)(frm, "btnAdd").PerformClick()
             Next
-            ' The 7-character pallet is not taken.
+            ' The 7-character pallet and the one with a letter are not taken.
             Assert.Equal(2, TestSetup.CountRows("tblMelnoTiaTemperature"))
             Dim nReadings As Integer = ServerRows("TemperatureReadings").Count()
 
