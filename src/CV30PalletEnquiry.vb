@@ -617,14 +617,14 @@ Public Class CV30PalletEnquiry
                 pvteClearPalletAttributes()
             Else
                 ' Only the first row is read. With no rows, Rows(0) throws and the handler below
-                ' reports it, so no field is changed.
+                ' blanks the fields and reports it.
                 With tblPallet.Rows(0)
                     ' Writes the service's pallet number back into txtPallet, which passes through
                     ' txtPallet_TextChanged. On CV30 RFID devices a new 20-character value there
                     ' starts another enquiry.
                     Me.PalletNumber = CType(.Item("pallet"), String)
-                    ' CType throws on a DBNull. Every field after the failing column keeps the
-                    ' previous pallet's text, and the error is reported below.
+                    ' CType throws on a DBNull. The handler below then blanks every field and
+                    ' reports the error.
                     Me.TempPC = CType(.Item("temppc"), String)
                     Me.Material = CType(.Item("material"), String)
                     Me.PackType = CType(.Item("packtype"), String)
@@ -710,6 +710,7 @@ Public Class CV30PalletEnquiry
 
 
         Catch ex As Exception
+            pvteClearPalletAttributes()
             cErrorHandler.ApplicationErrorHandler("PalletEnquiry", "pvtePopulatePallet", ex.Message, True)
 
         End Try
@@ -743,6 +744,7 @@ Public Class CV30PalletEnquiry
         Me.PreLoad = ""
         Me.StoreChar = ""
         Me.lblmatInd.Text = ""
+        Me.grdGrowerLines.DataSource = Nothing
     End Sub
 
     ''' <summary>

@@ -519,7 +519,7 @@ Public Class PalletEnquiry
             rowPallet = tblPallet.Rows(0)
 
             ' These columns are required. A missing column or a DBNull value (CType of DBNull to
-            ' String throws) stops filling at that field, and later labels keep their old text.
+            ' String throws) stops filling at that field, and the Catch blanks every label.
             Me.PalletNumber = CType(rowPallet.Item("pallet"), String)
             Me.TempPC = CType(rowPallet.Item("temppc"), String)
             Me.Material = CType(rowPallet.Item("material"), String)
@@ -625,6 +625,7 @@ Public Class PalletEnquiry
             rowPallet = Nothing
 
         Catch ex As Exception
+            pvteClearPalletAttributes()
             ApplicationErrorHandler("PalletEnquiry", "pvtePopulatePallet", ex.Message, True)
         End Try
 

@@ -485,11 +485,11 @@ Partial Public Class WinCEPalletEnquiry
             If tblPallet Is Nothing Then
                 pvteClearPalletAttributes()
             Else
-                ' Only the first row is read. An empty table throws here, the handler below
-                ' reports it, and every label keeps its previous value.
+                ' Only the first row is read. An empty table throws here, and the handler below
+                ' blanks every label and reports it.
                 Dim rowPallet As DataRow = tblPallet.Rows(0)
-                ' CStr throws on a DBNull, so a null in any of these columns stops the rest.
-                ' Fields already set show the new pallet, and the rest keep the old one.
+                ' CStr throws on a DBNull, so a null in any of these columns stops the rest,
+                ' and the handler below blanks every label.
                 PalletNumber = CStr(rowPallet("pallet"))
                 TempPC = CStr(rowPallet("temppc"))
                 Material = CStr(rowPallet("material"))
@@ -611,6 +611,7 @@ Partial Public Class WinCEPalletEnquiry
                 rowPallet = Nothing
             End If
         Catch ex As Exception
+            pvteClearPalletAttributes()
             cErrorHandler.ApplicationErrorHandler("PalletEnquiry", "pvtePopulatePallet", ex.Message, True)
         End Try
     End Function

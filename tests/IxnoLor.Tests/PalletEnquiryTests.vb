@@ -34,6 +34,15 @@ Public Class PalletEnquiryTests
         TestSetup.Invoke(frm, "txtPallet_KeyPress", frm, New KeyPressEventArgs(ChrW(13)))
     End Sub
 
+    ' The service's Pallet table for pallet 00031002 with a null temppc.
+    Private Shared Function pvteNullTemppc() As DataTable
+        Dim tbl As New DataTable("Pallet")
+        tbl.Columns.Add("pallet")
+        tbl.Columns.Add("temppc")
+        tbl.Rows.Add("00031002", DBNull.Value)
+        Return tbl
+    End Function
+
     <Fact>
     Public Sub EnquiryShowsPalletGrowerLinesHoldsAndTemps()
         Using objDialogs As New cDialogs()
@@ -70,6 +79,10 @@ Public Class PalletEnquiryTests
             TestSetup.Invoke(frm, "grdGrowerLines_Click", frm, EventArgs.Empty)
             Assert.Equal("HH", TestSetup.Control(Of TextBox)(frm, "txtInternalHolds").Text)
 
+            TestSetup.Invoke(frm, "pvtePopulatePallet", pvteNullTemppc())
+            Assert.Equal("", TestSetup.Control(Of TextBox)(frm, "txtInternalHolds").Text)
+            objDialogs.Messages.Clear()
+
             pvteEnter(frm, "99999999")
             Assert.Equal("Pallet '99999999' is not known to the server.", objDialogs.Text)
             For Each szName As String In New String() {"lblRow", "lblVariety", "lblmatInd", "lblGLMatArea", "lblGLProtocol"}
@@ -97,10 +110,16 @@ Public Class PalletEnquiryTests
             Assert.Equal(New String() {"A03", "A01"}, tbl.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("row"))).ToArray())
             Assert.Equal("checker", tbl.Rows(1)("username"))
 
+            ' A pallet row with a null in a required column leaves nothing of the pallet before.
+            TestSetup.Invoke(frm, "pvtePopulatePallet", pvteNullTemppc())
+            Assert.Equal("", TestSetup.Control(Of Label)(frm, "lblRow").Text)
+            objDialogs.Messages.Clear()
+
             txt.Text = "99999999"
             TestSetup.Invoke(frm, "txtPallet_KeyDown", txt, New KeyEventArgs(Keys.Enter))
             Assert.Equal("Unable to retrieve pallet '99999999' details. Please enter a valid pallet.", objDialogs.Text)
             Assert.Equal("", TestSetup.Control(Of Label)(frm, "lblRow").Text)
+            Assert.Null(TestSetup.Control(Of DataGrid)(frm, "grdGrowerLines").DataSource)
 
             ' A pallet with no movements shows none of the previous pallet's.
             TestSetup.Control(Of TabControl)(frm, "tabPallet").SelectedIndex = 0
