@@ -629,13 +629,12 @@ Public Class TempRecord
 
 #Region "Form Controls"
     ''' <summary>
-    ''' mbRowIsDirty is set only for changes made while mbFormIsLoading is True, that is while
-    ''' OpenForm or ProcessPalletEnquiry fill the fields. Typing in txtRow leaves it unchanged. It
-    ''' is sent with each live reading and cleared after a successful send.
+    ''' mbRowIsDirty is set only for changes made while mbFormIsLoading is False, so the fill by
+    ''' OpenForm or ProcessPalletEnquiry leaves it unchanged and typing in txtRow sets it. It is
+    ''' sent with each live reading and cleared after a successful send.
     ''' </summary>
     Private Sub txtRow_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRow.TextChanged
         If Not mbFormIsLoading Then
-        Else
             mbRowIsDirty = True
         End If
     End Sub

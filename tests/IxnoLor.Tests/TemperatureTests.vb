@@ -90,6 +90,14 @@ Public Class TemperatureTests
             Dim odtr As DataRow = ServerRows("TemperatureReadings").Last()
             Assert.Equal("00032001 B01 1 T 1.8 2025-W17 HJ,MKT", String.Join(" ", odtr("Pallet"), odtr("Row"), odtr("Col"), odtr("Hei"), odtr("Temp"), odtr("IsoDate"), odtr("Holds")))
             Assert.Equal("", TestSetup.Control(Of TextBox)(frm, "txtTemp").Text)
+
+            ' A row typed by hand moves the pallet there.
+            For Each szField As String() In {({"txtPalletNumber", "00032004"}), ({"txtRow", "B02"}), ({"txtColumn", "3"}), ({"txtHeight", "B"}), ({"txtTemp", "1.1"})}
+                TestSetup.Control(Of TextBox)(frm, szField(0)).Text = szField(1)
+            Next
+            TestSetup.Control(Of Button)(frm, "btnSend").PerformClick()
+            odtr = ServerRows("Pallets").First(Function(r) CStr(r("Pallet")) = "00032004")
+            Assert.Equal("B02 3 B", String.Join(" ", CStr(odtr("Room")) & CStr(odtr("Row")), odtr("Position"), odtr("Level")))
         End Using
     End Sub
 
