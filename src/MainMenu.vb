@@ -437,8 +437,8 @@ Public Class MainMenu
             End If
 
             ' The tab is matched by its caption, so renaming "Transfers" in the designer would
-            ' hide every tab in Avo mode.
-            If gobjSetting.IsAvo = True Then
+            ' hide every tab in Avo mode. On a VC5090 there are no tabs left to hide.
+            If gobjSetting.IsAvo = True AndAlso tabRF IsNot Nothing Then
                 Dim coll As New Microsoft.VisualBasic.Collection
                 For Each objTabpage As TabPage In tabRF.TabPages
                     If Not objTabpage.Text = "Transfers" Then
