@@ -61,6 +61,10 @@ Partial Public Class About
                 ResizeScreenForCV31(Me, True, 0, 0, False)
             End If
 
+            ' The version replies Invoke onto this form, so its window is made here, on the form's
+            ' own thread, before they are asked for.
+            Me.CreateHandle()
+
             'get all versions
             pvtePopulateVersions()
             pvteDisplayRfStatus(True)
