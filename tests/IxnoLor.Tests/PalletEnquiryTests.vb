@@ -162,6 +162,12 @@ Public Class PalletEnquiryTests
             Dim frm As Form = Application.OpenForms.Cast(Of Form)().Last(Function(f) f.GetType() Is objEnquiryType)
             Assert.False(frmRepack.Visible)
             Assert.Equal("B02", TestSetup.Control(Of Label)(frm, "lblRow").Text)
+            If bWinCE Then
+                ' A pallet row with a null in a required column leaves nothing of the pallet before.
+                TestSetup.Invoke(frm, "pvtePopulatePallet", pvteNullTemppc())
+                Assert.Equal("", TestSetup.Control(Of Label)(frm, "lblRow").Text)
+                objDialogs.Messages.Clear()
+            End If
 
             frm.Close()
             Assert.False(frm.Visible)
